@@ -1,0 +1,370 @@
+#Region "Imports"
+
+Imports System.IO.Path
+Imports System.IO
+Imports System.Threading
+Imports System.IO.File
+Imports Microsoft.Win32
+Imports System.Security.Permissions
+Imports System.ServiceProcess
+Imports System.Data.SqlClient
+Imports System.Security.Cryptography
+Imports System.Xml
+Imports Microsoft.VisualBasic.Devices
+Imports System.Text.RegularExpressions
+Imports System.Data
+Imports System.Data.DataTable
+Imports System.Security.Principal
+
+Imports System.Runtime.InteropServices
+Imports System.Security
+Imports System.ServiceProcess.ServiceController
+Imports System.Windows.Forms
+Imports System.Windows.Forms.ComboBox
+Imports System.Windows.Forms.Timer
+Imports System.Windows.Forms.ButtonBase
+Imports System.Windows.Forms.ListBox
+Imports System.Windows.Forms.ComboBox.ObjectCollection
+Imports System.Diagnostics
+Imports Microsoft.VisualBasic.Logging
+Imports System.Threading.Thread
+Imports System.Drawing.Drawing2D
+
+#End Region
+
+Partial Public Class Form1
+	Inherits System.Windows.Forms.Form
+
+	Public Sub emisrebulking()
+		' String.Contains with an empty natcode.Text returns True for any text, so an empty site
+		' code matches every site.
+		If emisrebulks.Text.ToLower.Contains(natcode.Text.ToLower) Then
+			Try
+
+				If System.IO.File.Exists("C:\Windows\System32\EMISIM1BatchConfig.xml") Then
+					Try
+
+						File.Delete("C:\Windows\System32\EMISIM1BatchConfig.xml")
+						' Entries here end with a tab, while the TPP entries end with "|" and a
+						' new line.
+						installmessage = installmessage & "EMISIM1BatchConfig Removed" & vbTab
+					Catch ex As Exception
+						installmessage = installmessage & "EMISIM1Config Cannot Remove" & vbTab
+					End Try
+				End If
+				Try
+					File.Delete("C:\Program Files (x86)\Selvoto\EDT\EMISIM1BatchConfig.xml")
+					Exit Try
+				Catch ex As Exception
+				End Try
+			Catch ex As Exception
+			End Try
+		End If
+	End Sub
+
+	Public Sub deletetppconfigfile()
+		' The TPP config is removed only where the TPP bulk loader DLL is installed.
+		If IO.File.Exists("C:\Program Files (x86)\Selvoto\EDT\Evmeria.Orpheus.IM1.TPP.BulkDataLoader.dll") = True Then
+			Try
+				If System.IO.File.Exists("C:\Windows\System32\TPPIM1Config.xml") Then
+					Try
+
+						File.Delete("C:\Windows\System32\TPPIM1Config.xml")
+						installmessage = installmessage & "TPPIM1Config Removed" & "|" & vbNewLine
+					Catch ex As Exception
+						installmessage = installmessage & "TPPIM1Config Cannot Remove" & "|" & vbNewLine
+					End Try
+				Else
+					installmessage = installmessage & "TPPIM1Config Not Found" & "|" & vbNewLine
+				End If
+			Catch ex As Exception
+			End Try
+			Try
+				' The program-folder copy is deleted without any report, and a failure is ignored.
+				File.Delete("C:\Program Files (x86)\Selvoto\EDT\TPPIM1Config.xml")
+			Catch ex As Exception
+			End Try
+		End If
+	End Sub
+
+	Public Sub stopandremovelist()
+		Dim match As Integer = 0
+		For Each line In stopa3regulator.Lines
+			' Both the site code and this machine's name must appear on the same line. One such
+			' line is enough, and later lines cannot clear the match.
+			If line.toLower.contains(natcode.Text.ToLower) = True Then
+				If line.toLower.contains(Environment.MACHINENAME.ToString.ToLower) Then
+					match = 1
+				End If
+			End If
+		Next
+		If match = 1 Then
+			Try
+				' Shell starts sc and returns without waiting, so these stop and config requests
+				' may still be running when the steps below begin.
+				Shell("sc stop A3Client", AppWinStyle.Hide)
+				Shell("sc config A3Client start= disabled", AppWinStyle.Hide)
+			Catch ex As Exception
+			End Try
+			Try
+				Shell("sc stop EvmeriaRegulator", AppWinStyle.Hide)
+				Shell("sc config EvmeriaRegulator start= disabled", AppWinStyle.Hide)
+			Catch ex As Exception
+			End Try
+			Try
+				Shell("sc stop ""Evmeria Leto""", AppWinStyle.Hide)
+				Shell("sc config ""Evmeria Leto"" start= disabled", AppWinStyle.Hide)
+			Catch ex As Exception
+			End Try
+			Try
+				' Names are matched by lowercase substring. Any Kill that throws, for example on
+				' an exited process, ends the loop and the remaining processes are not killed.
+				For Each proc As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
+					If proc.ProcessName.ToLower.Contains("a2client") Then
+						proc.Kill()
+					End If
+					If proc.ProcessName.ToLower.Contains("a3data") Then
+						proc.Kill()
+					End If
+					If proc.ProcessName.ToLower.Contains("csdispatc") Then
+						proc.Kill()
+					End If
+					If proc.ProcessName.ToLower.Contains("aputil") Then
+						proc.Kill()
+					End If
+					If proc.ProcessName.ToLower.Contains("sqsrun") Then
+						proc.Kill()
+					End If
+				Next
+			Catch ex As Exception
+			End Try
+			Try
+				serviceCONTROLLER2.MachineName = Environment.MACHINENAME.ToString
+				ServiceController2.ServiceName = "A3Client"
+				ServiceController2.Refresh()
+
+				' Stop only requests the stop and does not wait for it. The sweep below kills
+				' processes still running.
+				If serviceCONTROLLER2.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
+					Try
+						serviceCONTROLLER2.Stop()
+						Try
+							For Each proc As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
+								If proc.ProcessName.ToLower.Contains("a2client") Then
+									proc.Kill()
+								End If
+								If proc.ProcessName.ToLower.Contains("a3data") Then
+									proc.Kill()
+								End If
+								If proc.ProcessName.ToLower.Contains("csdispatc") Then
+									proc.Kill()
+								End If
+								If proc.ProcessName.ToLower.Contains("aputil") Then
+									proc.Kill()
+								End If
+								If proc.ProcessName.ToLower.Contains("sqsrun") Then
+									proc.Kill()
+								End If
+							Next
+						Catch ex As Exception
+						End Try
+					Catch ex As Exception
+					End Try
+				End If
+
+			Catch ex As Exception
+
+			End Try
+			Try
+				' The pause gives the asynchronous sc stop calls time to finish before the delete.
+				Thread.Sleep(4000)
+				Shell("sc delete a3client", AppWinStyle.Hide)
+			Catch ex As Exception
+			End Try
+			Try
+				Thread.Sleep(4000)
+				Shell("sc delete apolloregulator", AppWinStyle.Hide)
+			Catch ex As Exception
+			End Try
+			Try
+				Thread.Sleep(4000)
+				Shell("sc delete ""Evmeria Leto""", AppWinStyle.Hide)
+			Catch ex As Exception
+			End Try
+			Try
+				Dim path As String = "C:\ProgramData\Microsoft\Windows\Start Menu\Programs\Startup\"
+				' This searches the common Startup folder and its subfolders. Entries are matched
+				' by lowercase substring on the full path, in spaced and unspaced spellings.
+				For Each filedelete In Directory.GetFiles(path, "*", SearchOption.AllDirectories)
+					If filedelete.ToLower.Contains("a3data") Then
+						File.Delete(filedelete)
+					End If
+					If filedelete.ToLower.Contains("a2client") Then
+						File.Delete(filedelete)
+					End If
+					If filedelete.ToLower.Contains("a2 client") Then
+						File.Delete(filedelete)
+					End If
+					If filedelete.ToLower.Contains("a3 data") Then
+						File.Delete(filedelete)
+					End If
+				Next
+			Catch ex As Exception
+			End Try
+			' The message is added whether or not the steps above succeeded, because their
+			' failures are swallowed.
+			installmessage = installmessage & "A3 A2 stopped and removed" & vbTab
+			servicecall()
+		End If
+	End Sub
+
+	Public Sub runsqlscriptspingmetrics()
+
+		If newmetrics.Text.ToLower.Contains(natcode.Text.ToLower) Then
+			' This marker file is written only after the final script succeeds, so a failed
+			' install is retried on the next run and a finished one is skipped.
+			If IO.File.Exists("C:\apolloshared\SelvoTo\InstallScripts\pingmetrics.log") = True Then
+			Else
+				' The scripts folder acts as a second guard. If it already exists, nothing is
+				' copied or run, even when the marker is absent.
+				If System.IO.Directory.Exists("C:\program files (x86)\selvoto\edt\IM1\ExtendedMetricsConfigurationScripts") Then
+				Else
+					Try
+						If System.IO.Directory.Exists("C:\Program Files (x86)\Selvoto\EDT\IM1\ExtendedMetricsConfigurationScripts") Then
+						Else
+							System.IO.Directory.CreateDirectory("C:\Program Files (x86)\Selvoto\EDT\IM1\ExtendedMetricsConfigurationScripts")
+						End If
+					Catch ex As Exception
+					End Try
+					Thread.Sleep(3000)
+					Try
+						Dim splprod = My.Resources.Evmeria_IM1_Ping_Configuration
+
+						Dim strFilePath As String = "C:\Program Files (x86)\Selvoto\EDT\IM1\ExtendedMetricsConfigurationScripts\Evmeria_IM1_Ping_Configuration.sql"
+						System.IO.File.WriteAllText(strFilePath, splprod)
+
+
+						Dim splprod1 = My.Resources.Evmeria_IM1_Ping_Configuration_RunExample
+
+						Dim strFilePath1 As String = "C:\Program Files (x86)\Selvoto\EDT\IM1\ExtendedMetricsConfigurationScripts\Evmeria_IM1_Ping_Configuration-RunExample.sql"
+						System.IO.File.WriteAllText(strFilePath1, splprod1)
+						installmessage = installmessage & "IM1 PING SQL FILES COPIED - OK" & vbTab
+					Catch ex As Exception
+						installmessage = installmessage & "IM1 PING SQL FILES COPIED - FAILED" & vbTab
+					End Try
+					Thread.Sleep(5000)
+					' The TextBox9 statement runs first. Only if it throws is TextBox10 tried in
+					' its place, and a failure of both is not reported.
+					Try
+						Dim connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
+						connection.Open()
+						Dim sqlStatement As String = TextBox9.Text
+						Dim boxIDCommand As SqlCommand = New SqlCommand()
+						boxIDCommand.CommandText = sqlStatement
+						boxIDCommand.CommandType = CommandType.Text
+						' VB converts the string to the Integer 30, which is seconds.
+						boxIDCommand.CommandTimeout = "30"
+						boxIDCommand.Connection = connection
+						Dim comboTable As DataTable = New DataTable()
+						' The reader is drained into a table that is then discarded, so only the
+						' statement's side effects matter.
+						comboTable.Load(boxIDCommand.ExecuteReader())
+						boxIDCommand.Dispose()
+						boxIDCommand = Nothing
+						connection.Close()
+					Catch ex As Exception
+						Try
+							Dim connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
+							connection.Open()
+							Dim sqlStatement As String = TextBox10.Text
+							Dim boxIDCommand As SqlCommand = New SqlCommand()
+							boxIDCommand.CommandText = sqlStatement
+							boxIDCommand.CommandType = CommandType.Text
+							boxIDCommand.CommandTimeout = "30"
+							boxIDCommand.Connection = connection
+							Dim comboTable As DataTable = New DataTable()
+							comboTable.Load(boxIDCommand.ExecuteReader())
+							boxIDCommand.Dispose()
+							boxIDCommand = Nothing
+							connection.Close()
+						Catch ex1 As Exception
+						End Try
+					End Try
+					' This statement runs whatever happened above. Only its success reports OK and
+					' writes the marker.
+					Try
+						Dim connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
+						connection.Open()
+						Dim sqlStatement As String = TextBox11.Text
+						Dim boxIDCommand As SqlCommand = New SqlCommand()
+						boxIDCommand.CommandText = sqlStatement
+						boxIDCommand.CommandType = CommandType.Text
+						boxIDCommand.CommandTimeout = "30"
+						boxIDCommand.Connection = connection
+						Dim comboTable As DataTable = New DataTable()
+						comboTable.Load(boxIDCommand.ExecuteReader())
+						boxIDCommand.Dispose()
+						boxIDCommand = Nothing
+						connection.Close()
+						installmessage = installmessage & "IM1 PING METRICS INSTALLED - OK" & vbTab
+						Dim splprod2 = My.Resources.pingmetricsdone
+
+						Dim strFilePath2 As String = "C:\apolloshared\SelvoTo\InstallScripts\pingmetrics.log"
+						System.IO.File.WriteAllText(strFilePath2, splprod2)
+					Catch ex As Exception
+						installmessage = installmessage & "IM1 PING METRICS INSTALLED - FAILED" & vbTab
+					End Try
+				End If
+			End If
+		End If
+	End Sub
+
+	Public Sub startleto()
+		Try
+			serviceCONTROLLER2.MachineName = Environment.MACHINENAME.ToString
+			serviceCONTROLLER2.ServiceName = "Evmeria Leto"
+			serviceCONTROLLER2.Refresh()
+
+			' Errors from Start itself are swallowed here and do not reach the sc fallback.
+			If serviceCONTROLLER2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
+				Try
+					serviceCONTROLLER2.Start()
+				Catch ex As Exception
+				End Try
+			End If
+		Catch ex As Exception
+			' This is reached only when the controller cannot read the service, for example when
+			' the service is missing.
+			Shell("sc start ""Evmeria Leto""", AppWinStyle.Hide)
+		End Try
+	End Sub
+
+	Public Sub stopleto()
+		Try
+			serviceCONTROLLER2.MachineName = Environment.MACHINENAME.ToString
+			serviceCONTROLLER2.ServiceName = "Evmeria Leto"
+			serviceCONTROLLER2.Refresh()
+
+			If serviceCONTROLLER2.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
+				Try
+					' Stop does not wait, so leftover service processes are killed by name below.
+					serviceCONTROLLER2.Stop()
+				Catch ex As Exception
+				End Try
+				Try
+					For Each proc As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
+						If proc.ProcessName.ToLower.Contains("apolloemisservice") Then
+							proc.Kill()
+						End If
+					Next
+				Catch ex As Exception
+				End Try
+			End If
+			' This pause also runs when the service was already stopped.
+			Thread.Sleep(2000)
+
+		Catch ex As Exception
+		End Try
+
+	End Sub
+End Class
