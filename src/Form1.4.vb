@@ -397,9 +397,9 @@ Partial Public Class Form1
     Sub pcsoffsetruninhour()
         If changea3times.Text.ToLower.Contains(natcode.Text.ToLower) = True Then
 
-            ' At 23:00 this gives 24, not 0, because the hour is not wrapped. It only changes when
-            ' changea3times contains the nat code.
-            runinhouremis = Now.Hour + 1
+            ' The next hour of the day as two-digit text: at 23:00 this gives "00". It only changes
+            ' when changea3times contains the nat code.
+            runinhouremis = Now.AddHours(1).ToString("HH")
         End If
     End Sub
 

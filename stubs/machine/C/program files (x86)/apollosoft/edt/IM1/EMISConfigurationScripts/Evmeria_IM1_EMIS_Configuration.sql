@@ -1,0 +1,7 @@
+INSERT INTO [dbo].[Loader] ([Name], [LoaderTypeID]) VALUES ('IM1 EMIS SFTP Loader', 4)
+GO
+INSERT INTO [dbo].[SourceConfiguration] ([SourceID], [Name], [Value]) VALUES
+(4, 'HOST', NULL), (4, 'Port', NULL), (4, 'USERNAME', NULL), (4, 'PASSWORD', NULL), (4, 'PASSPHRASE', NULL),
+(4, 'SFTPPPKFILEPATH', NULL), (4, 'AGREEMENTGUID', NULL), (4, 'REMOTEDIRECTORY', NULL),
+(4, 'LOCALDESTINATIONDIRECTORY', NULL), (4, 'RUNINHOUR', '01'), (4, 'ARCHIVEFILES', 'true'), (4, 'PRACTICECODE', NULL)
+GO

@@ -1,0 +1,71 @@
+' Steps of Form1 that work on the practice machine through its stand-ins, called as Form1_Load calls them.
+Public Class MachineStepTests
+
+    <Fact>
+    Public Sub ServicesAreFoundStartedAndStopped()
+        Using machine As New Machine("F84033", "EMIS", withSqlServer:=False)
+            File.WriteAllLines(Path.Combine(machine.Folder, "services", "MSSQL$APOLLOMED"), {"Stopped", "auto"})
+            File.Move(Path.Combine(machine.Folder, "services", "postgresql-x64-9.4"), Path.Combine(machine.Folder, "services", "postgresql-x64-10"))
+            Dim form = machine.NewForm1()
+            form.instancefound()
+            form.startapollomed()
+            form.stopa2sftp()
+            form.checkforrunningservices()
+            Assert.Equal("postgresql-x64-10", Machine.Field(form, "postgresservicenamefound"))
+            Assert.Equal("Running", File.ReadAllLines(Path.Combine(machine.Folder, "services", "MSSQL$APOLLOMED"))(0))
+            Assert.Contains("EvmeriaDataCollection NOT RUNNING|", Machine.Report(form))
+            Assert.DoesNotContain("POSTGRES NOT RUNNING", Machine.Report(form))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StopLetoStopsTheLetoService()
+        Using machine As New Machine("F84033", "EMIS", withSqlServer:=False)
+            machine.NewForm1().stopleto()
+            Assert.Equal("Stopped", File.ReadAllLines(Path.Combine(machine.Folder, "services", "Evmeria Leto"))(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OldResetTasksAreDeleted()
+        Using machine As New Machine("F84033", "EMIS", withSqlServer:=False)
+            machine.NewForm1().deleteapollores()
+            Machine.WaitUntil(Function() Not machine.Has("C:\Windows\System32\Tasks\LetoDaily"))
+            For Each task In {"EvmeriaStop", "Apollores9am", "Apollores5am", "LetoDaily"}
+                Assert.False(machine.Has("C:\Windows\System32\Tasks\" & task), task)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SystmOneFolderIsSharedAndPointedAt()
+        Using machine As New Machine("E86011", "TPP")
+            Dim form = machine.NewForm1()
+            form.fixtppsystemonefolder()
+            form.lookformanifest()
+            Machine.WaitUntil(Function() machine.Has("acls"))
+            Assert.Contains("C:\/SystemOneExtracts\ Folder Found|", Machine.Report(form))
+            Assert.Contains("C:\/SystemOneExtracts\E86011/SRManifest.csv Available|", Machine.Report(form))
+            Assert.Equal("/SystemOneExtracts=C:\/SystemOneExtracts /GRANT:Everyone,FULL", machine.Read("shares").Trim())
+            Assert.Equal("C:\/SystemOneExtracts /grant Everyone:(OI)(CI)F", machine.Read("acls").Trim())
+            Assert.False(machine.Has("C:\/SystemOneExtracts\E86011_Processed/SRPatient_old.csv"))
+            Assert.Equal("C:\/SystemOneExtracts\E86011", Machine.SourceValue("DIRECTORY", 5))
+            Assert.Equal("C:\/SystemOneExtracts\", Machine.SourceValue("STRATEGICREPORTDIR", 5))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RgaPracticeGetsItsReportEventAndHostOrganisationOnce()
+        Using machine As New Machine("E86011", "TPP", withSqlServer:=False)
+            Dim form = machine.NewForm1()
+            form.nwl()
+            Assert.Contains("<PracticeCode>E86011</PracticeCode>" & vbLf & "    <ReportName>Systems Integrated Care All Incremental_OptOutPatients.csv</ReportName>", machine.Read("C:\apolloshared\EvmeriaSoft\AdHocFiles\reportEvents.xml"))
+            Assert.EndsWith("</ReportEvents>" & vbLf, machine.Read("C:\apolloshared\EvmeriaSoft\AdHocFiles\reportEvents.xml"))
+            Assert.Contains("E86011", Machine.Postgres("acrweb", "SELECT organisation_code FROM apollosystems.hostorganisation"))
+            Assert.False(machine.Has("C:\apolloshared\hostorganisation.sql"))
+            form.writereportevents()
+            Assert.Contains("ReportEvents Created|" & vbCrLf & "Host Organisation updated|" & vbCrLf & "ReportEvents Already Has RALMELIN ALL PATIENTS|", Machine.Report(form))
+        End Using
+    End Sub
+
+End Class
