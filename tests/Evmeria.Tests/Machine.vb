@@ -20,7 +20,11 @@ Public Class Machine
         RunCommand("bash", {Path.Combine(Root, "stubs", "start"), "--lay", Folder, code, system})
         If withSqlServer Then
             sqlServer = StartProcess("mono", {Path.Combine(Root, "stubs/sqlserver/bin/Debug/net48/SqlServer.exe"), Path.Combine(Root, "stubs/sqlserver/seed.sql")})
-            AddHandler sqlServer.OutputDataReceived, Sub(sender, e) SyncLock SqlServerLog : SqlServerLog.AppendLine(e.Data) : End SyncLock
+            AddHandler sqlServer.OutputDataReceived, Sub(sender, e)
+                                                          SyncLock SqlServerLog
+                                                              SqlServerLog.AppendLine(e.Data)
+                                                          End SyncLock
+                                                      End Sub
             sqlServer.BeginOutputReadLine()
             WaitForPort(14330)
         End If
@@ -29,9 +33,10 @@ Public Class Machine
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Folder, "C:\Users\" & Environment.UserName & "\AppData\Roaming"))
     End Sub
 
-    ' Form1 as the program starts it, with the practice code and connection string read from this machine.
+    ' Form1 as the program starts it, with the folders, practice code and connection string of this machine.
     Public Function NewForm1() As Evmeria.Form1
         Dim form As New Evmeria.Form1
+        form.getprogfilepath()
         form.readlogandinifiles()
         Return form
     End Function
@@ -53,8 +58,9 @@ Public Class Machine
     End Function
 
     ' The value of a SourceConfiguration row in the SQL Server stand-in.
-    Public Shared Function SourceValue(name As String, sourceId As Integer) As Object
-        Return Query("SELECT [Value] FROM [EDTV2].[dbo].[SourceConfiguration] WHERE [Name] = '" & name & "' AND [SourceID] = " & sourceId).Rows(0)(0)
+    Public Shared Function SourceValue(name As String, sourceId As Integer) As String
+        Dim value = Query("SELECT [Value] FROM [EDTV2].[dbo].[SourceConfiguration] WHERE [Name] = '" & name & "' AND [SourceID] = " & sourceId).Rows(0)(0)
+        Return If(IsDBNull(value), Nothing, CStr(value))
     End Function
 
     Public Shared Function Query(sql As String) As DataTable
@@ -113,6 +119,7 @@ Public Class Machine
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.CurrentDirectory = previousFolder
+        SqlConnection.ClearAllPools()
         If sqlServer IsNot Nothing Then
             sqlServer.Kill()
             sqlServer.WaitForExit()

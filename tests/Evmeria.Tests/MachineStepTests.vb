@@ -42,15 +42,30 @@ Public Class MachineStepTests
         Using machine As New Machine("E86011", "TPP")
             Dim form = machine.NewForm1()
             form.fixtppsystemonefolder()
-            form.lookformanifest()
             Machine.WaitUntil(Function() machine.Has("acls"))
             Assert.Contains("C:\/SystemOneExtracts\ Folder Found|", Machine.Report(form))
-            Assert.Contains("C:\/SystemOneExtracts\E86011/SRManifest.csv Available|", Machine.Report(form))
             Assert.Equal("/SystemOneExtracts=C:\/SystemOneExtracts /GRANT:Everyone,FULL", machine.Read("shares").Trim())
             Assert.Equal("C:\/SystemOneExtracts /grant Everyone:(OI)(CI)F", machine.Read("acls").Trim())
-            Assert.False(machine.Has("C:\/SystemOneExtracts\E86011_Processed/SRPatient_old.csv"))
             Assert.Equal("C:\/SystemOneExtracts\E86011", Machine.SourceValue("DIRECTORY", 5))
             Assert.Equal("C:\/SystemOneExtracts\", Machine.SourceValue("STRATEGICREPORTDIR", 5))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WithoutAnExtractsFolderThePracticeFoldersAreMadeAndTheManifestFound()
+        Using machine As New Machine("E86011", "TPP")
+            Directory.Delete(Path.Combine(machine.Folder, "C:\", "SystemOneExtracts"))
+            ' The processed files are listed under the folder name with a trailing backslash.
+            Directory.CreateDirectory(Path.Combine(machine.Folder, "C:\SystemOneExtracts\E86011_Processed\"))
+            File.WriteAllText(Path.Combine(machine.Folder, "C:\SystemOneExtracts\E86011_Processed\", "SRPatient.csv"), "done")
+            Dim form = machine.NewForm1()
+            form.fixtppsystemonefolder()
+            File.WriteAllText(Path.Combine(machine.Folder, "C:\SystemOneExtracts\E86011", "SRManifest.csv"), "SRPatient.csv")
+            form.lookformanifest()
+            Assert.Contains("No SystemoneExtracts Folder Found|", Machine.Report(form))
+            Assert.True(machine.Has("C:\SystemOneExtracts\E86011\Archived"))
+            Assert.False(machine.Has("C:\SystemOneExtracts\E86011_Processed\/SRPatient.csv"))
+            Assert.Contains("C:\SystemOneExtracts\E86011/SRManifest.csv Available|", Machine.Report(form))
         End Using
     End Sub
 
