@@ -38,19 +38,21 @@ Namespace System.ServiceProcess
         End Property
 
         Public Sub Start()
-            Dim lines = File.ReadAllLines(StateFile())
+            Dim state = StateFile()
+            Dim lines = File.ReadAllLines(state)
             If lines(0) = "Running" OrElse lines(1) = "disabled" Then
                 Throw New InvalidOperationException("Cannot start service " & ServiceName & " on computer '" & MachineName & "'.")
             End If
-            File.WriteAllLines(StateFile(), {"Running", lines(1)})
+            File.WriteAllLines(state, {"Running", lines(1)})
         End Sub
 
         Public Sub [Stop]()
-            Dim lines = File.ReadAllLines(StateFile())
+            Dim state = StateFile()
+            Dim lines = File.ReadAllLines(state)
             If lines(0) = "Stopped" Then
                 Throw New InvalidOperationException("Cannot stop " & ServiceName & " service on computer '" & MachineName & "'.")
             End If
-            File.WriteAllLines(StateFile(), {"Stopped", lines(1)})
+            File.WriteAllLines(state, {"Stopped", lines(1)})
         End Sub
 
         ' Service names are matched without regard to case, as Windows does.

@@ -97,7 +97,7 @@ Public Class Machine
         Return Process.Start(info)
     End Function
 
-    Private Shared Sub WaitForPort(port As Integer)
+    Public Shared Sub WaitForPort(port As Integer)
         For attempt = 1 To 100
             Try
                 Using client As New TcpClient("127.0.0.1", port)

@@ -39,7 +39,7 @@ Public Class RunTests
     Public Sub StopAndRemoveListRemovesA3AndEndsTheRunWithItsReport()
         Using machine As New Machine("E86011", "TPP", withSqlServer:=False)
             Using keyDelivery = Process.Start("mono", """" & Path.Combine(Machine.Root, "stubs/keydelivery/bin/Debug/net48/KeyDelivery.exe") & """ 8731 ReportInstallResult.txt")
-                Threading.Thread.Sleep(2000)
+                Machine.WaitForPort(8731)
                 Machine.RunCommand("mono", {New Uri(GetType(RunTests).Assembly.CodeBase).LocalPath, "http://127.0.0.1:8731/IMKeyDelivery/Service.asmx"})
                 keyDelivery.Kill()
             End Using
