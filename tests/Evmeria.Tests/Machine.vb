@@ -57,6 +57,11 @@ Public Class Machine
         Return File.ReadAllText(Path.Combine(Folder, windowsName))
     End Function
 
+    ' The state and start type of a service, as the ServiceProcess and sc stand-ins keep them.
+    Public Function Service(name As String) As String()
+        Return File.ReadAllLines(Path.Combine(Folder, "services", name))
+    End Function
+
     ' The value of a SourceConfiguration row in the SQL Server stand-in.
     Public Shared Function SourceValue(name As String, sourceId As Integer) As String
         Dim value = Query("SELECT [Value] FROM [EDTV2].[dbo].[SourceConfiguration] WHERE [Name] = '" & name & "' AND [SourceID] = " & sourceId).Rows(0)(0)

@@ -12,7 +12,7 @@ Public Class MachineStepTests
             form.stopa2sftp()
             form.checkforrunningservices()
             Assert.Equal("postgresql-x64-10", Machine.Field(form, "postgresservicenamefound"))
-            Assert.Equal("Running", File.ReadAllLines(Path.Combine(machine.Folder, "services", "MSSQL$APOLLOMED"))(0))
+            Assert.Equal("Running", machine.Service("MSSQL$APOLLOMED")(0))
             Assert.Contains("EvmeriaDataCollection NOT RUNNING|", Machine.Report(form))
             Assert.DoesNotContain("POSTGRES NOT RUNNING", Machine.Report(form))
         End Using
@@ -22,7 +22,7 @@ Public Class MachineStepTests
     Public Sub StopLetoStopsTheLetoService()
         Using machine As New Machine("F84033", "EMIS", withSqlServer:=False)
             machine.NewForm1().stopleto()
-            Assert.Equal("Stopped", File.ReadAllLines(Path.Combine(machine.Folder, "services", "Evmeria Leto"))(0))
+            Assert.Equal("Stopped", machine.Service("Evmeria Leto")(0))
         End Using
     End Sub
 

@@ -22,7 +22,7 @@ Public Class PatchStepTests
             form.changea3runtimes()
             Dim ini = machine.Read("\Selvoto\A3\Practice1\A3DataClient.INI")
             Assert.Equal("[Settings]" & vbCrLf & "PollServerMinutes=120" & vbCrLf & "[ActivePeriods]" & vbLf & "start=05:00:00" & vbLf & "end=20:59:00" & vbLf, ini)
-            Assert.Equal("Running", File.ReadAllLines(Path.Combine(machine.Folder, "services", "A3Client"))(0))
+            Assert.Equal("Running", machine.Service("A3Client")(0))
         End Using
     End Sub
 
@@ -46,8 +46,8 @@ Public Class PatchStepTests
             Dim form = machine.NewForm1()
             form.a3standalone.Text = "F84033"
             form.turna3tostandalone()
-            Machine.WaitUntil(Function() Not File.Exists(Path.Combine(machine.Folder, "services", "A3Client")))
-            Assert.False(File.Exists(Path.Combine(machine.Folder, "services", "A3Client")))
+            Machine.WaitUntil(Function() Not machine.Has("services/A3Client"))
+            Assert.False(machine.Has("services/A3Client"))
             Assert.Equal("TargetPath=\apollosoft\SQLSuite\A3DataClient.EXE" & vbCrLf & "WindowStyle=1" & vbCrLf, machine.Read("C:\ProgramData\Microsoft\Windows\Start Menu\Programs\Startup\A3DataClient.exe.lnk"))
             Assert.StartsWith("TargetPath=\apollosoft\A2\Client\A2Client.exe", machine.Read("C:\ProgramData\Microsoft\Windows\Start Menu\Programs\Startup\A2Client.exe.lnk"))
             Assert.StartsWith("TargetPath=\apollosoft\SQLSuite\A3DataClient.EXE", machine.Read("C:\Users\" & Environment.UserName & "\Desktop\A3DataClient.exe.lnk"))

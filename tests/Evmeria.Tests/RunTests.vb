@@ -43,12 +43,11 @@ Public Class RunTests
                 Machine.RunCommand("mono", {New Uri(GetType(RunTests).Assembly.CodeBase).LocalPath, "http://127.0.0.1:8731/IMKeyDelivery/Service.asmx"})
                 keyDelivery.Kill()
             End Using
-            Dim services = Path.Combine(machine.Folder, "services")
-            Machine.WaitUntil(Function() Not File.Exists(Path.Combine(services, "Evmeria Leto")))
+            Machine.WaitUntil(Function() Not machine.Has("services/Evmeria Leto"))
             Assert.Contains("InstallMessage:" & vbLf & "E86011|" & vbCrLf & "A3 A2 stopped and removed" & vbTab, machine.Read("ReportInstallResult.txt"))
-            Assert.False(File.Exists(Path.Combine(services, "A3Client")))
-            Assert.False(File.Exists(Path.Combine(services, "Evmeria Leto")))
-            Assert.Equal({"Stopped", "disabled"}, File.ReadAllLines(Path.Combine(services, "EvmeriaRegulator")))
+            Assert.False(machine.Has("services/A3Client"))
+            Assert.False(machine.Has("services/Evmeria Leto"))
+            Assert.Equal({"Stopped", "disabled"}, machine.Service("EvmeriaRegulator"))
             Assert.False(machine.Has("C:\ProgramData\Microsoft\Windows\Start Menu\Programs\Startup\/A3 Data Client.lnk"))
         End Using
     End Sub
