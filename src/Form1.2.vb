@@ -87,6 +87,8 @@ Partial Public Class Form1
         '''emis r2 patch
 
         If emisrtwopatch.Text.ToLower.Contains(natcode.Text.ToLower) Then
+            Dim pgpassfile As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\postgresql\pgpass.conf"
+            Dim oldpgpass As Byte() = If(File.Exists(pgpassfile), File.ReadAllBytes(pgpassfile), Nothing)
             'download the emisr2patch from resource ,save it as emisr2.sql,used in the a postgres command.
             Try
 
@@ -106,7 +108,7 @@ Partial Public Class Form1
                 ' psql on Windows reads stored passwords from pgpass.conf under roaming AppData.
                 ' Each line has the form host:port:database:user:password, and * matches any
                 ' database. This lets --no-password connect without a prompt. Any existing file is
-                ' overwritten.
+                ' overwritten, and put back at the end; otherwise this one is deleted then.
                 Dim objWriter As New System.IO.StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\postgresql\pgpass.conf")
                 objWriter.WriteLine("localhost:5432:*:postgres:PASSWORD_PLACEHOLDER")
                 objWriter.Close()
@@ -131,8 +133,13 @@ Partial Public Class Form1
                 sqlprog.WaitForExit()
 
                 ' installmessage builds up across patches, and each entry ends with "|" and a line
-                ' break.
-                installmessage &= "Emis R2 Patch Applied" & "|" & vbCrLf
+                ' break. cmd exits with psql's exit code, which is not 0 when psql cannot connect
+                ' or the script was not written.
+                If sqlprog.ExitCode = 0 Then
+                    installmessage &= "Emis R2 Patch Applied" & "|" & vbCrLf
+                Else
+                    installmessage &= "Emis R2 Patch - ERROR" & "|" & vbCrLf
+                End If
 
             Catch ex As Exception
 
@@ -142,6 +149,7 @@ Partial Public Class Form1
             Try
                 ' Runs even if writing the file or running psql failed, so the script file does
                 ' not stay in the shared folder.
+                If oldpgpass IsNot Nothing Then File.WriteAllBytes(pgpassfile, oldpgpass) Else File.Delete(pgpassfile)
                 File.Delete("C:\apolloshared\emisr2.sql")
             Catch ex As Exception
 

@@ -6,6 +6,8 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Sub inputhostorganisation()
+        Dim pgpassfile As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\postgresql\pgpass.conf"
+        Dim oldpgpass As Byte() = If(File.Exists(pgpassfile), File.ReadAllBytes(pgpassfile), Nothing)
 
         Try
 
@@ -25,15 +27,15 @@ Partial Public Class Form1
             End If
             ' On Windows, psql reads pgpass.conf from this AppData folder. With --no-password,
             ' psql fails instead of prompting when no entry matches. The StreamWriter
-            ' overwrites any existing file.
+            ' overwrites any existing file, which is put back at the end; otherwise this one
+            ' is deleted then.
             Dim filepgpass As New StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\postgresql\pgpass.conf")
             filepgpass.WriteLine("localhost:5432:*:postgres:YOUR_PASSWORD")
             filepgpass.Close()
             System.Threading.Thread.Sleep(3000)
             dbin = ""
             ' Only this one install path is looked for. If it is absent, dbin stays "", cmd
-            ' gets an empty program name, psql never runs, and the log line below is still
-            ' added.
+            ' gets an empty program name, psql never runs, and cmd's exit code says so below.
             If File.Exists("C:\Program Files\PostgreSQL\9.4\bin\psql.exe") Then
 
                 dbin = "C:\Program Files\PostgreSQL\9.4\bin\psql.exe"
@@ -53,8 +55,13 @@ Partial Public Class Form1
             SQLinstallation.Start()
             SQLinstallation.WaitForExit()
 
-            ' This is added once cmd exits, whatever psql's exit code.
-            installmessage = installmessage & "Host Organisation updated" & "|" & ControlChars.NewLine
+            ' cmd exits with psql's exit code, which is not 0 when psql is missing, cannot
+            ' connect or cannot read the script.
+            If SQLinstallation.ExitCode = 0 Then
+                installmessage = installmessage & "Host Organisation updated" & "|" & ControlChars.NewLine
+            Else
+                installmessage = installmessage & "Host Organisation update - ERROR" & "|" & ControlChars.NewLine
+            End If
 
         Catch ex As Exception
 
@@ -63,6 +70,7 @@ Partial Public Class Form1
 
         Try
             ' The script is deleted whether or not the update ran.
+            If oldpgpass IsNot Nothing Then File.WriteAllBytes(pgpassfile, oldpgpass) Else File.Delete(pgpassfile)
             File.Delete("C:\apolloshared\hostorganisation.sql")
         Catch ex As Exception
 
@@ -213,11 +221,10 @@ Partial Public Class Form1
                     installmessage = installmessage & "EDTV2 RECREATED SUCCESSFULLY |" & ControlChars.NewLine
 
                 Catch ex As Exception
-                    ' End terminates the whole application at once, so if the second batch
-                    ' fails, none of the script runs or SourceConfiguration resets below
-                    ' happen, and the log gathered so far is never used.
+                    ' A failed second batch is reported, and the scripts and SourceConfiguration
+                    ' resets below still run.
                     conincll.Close()
-                    End
+                    installmessage = installmessage & "EDTV2 RECREATE - ERROR |" & ControlChars.NewLine
                 Finally
                     conincll.Close()
                 End Try
@@ -239,9 +246,9 @@ Partial Public Class Form1
 
                     If g = 3 Then
                         ' When both loader DLLs exist, the EMIS script wins because it is
-                        ' checked second. When neither exists, justpassscripts keeps the
-                        ' previous pass's path, so CreateStoredProcs.sql runs again for g = 3
-                        ' and g = 4.
+                        ' checked second. When neither exists, the path is empty and the
+                        ' reader below throws, so g = 3 and g = 4 run no script.
+                        justpassscripts = ""
                         If File.Exists("C:\Program Files (x86)\Apollosoft\EDT\Evmeria.Orpheus.IM1.TPP.BulkDataLoader.dll") = True Then
                             justpassscripts = "C:\Program Files (x86)\Apollosoft\EDT\IM1\TPPConfigurationScripts\Evmeria_IM1_TPP_ConfigurationSP.sql"
                         End If
@@ -251,6 +258,7 @@ Partial Public Class Form1
                     End If
 
                     If g = 4 Then
+                        justpassscripts = ""
                         If File.Exists("C:\Program Files (x86)\Apollosoft\EDT\Evmeria.Orpheus.IM1.TPP.BulkDataLoader.dll") = True Then
                             justpassscripts = "C:\Program Files (x86)\Apollosoft\EDT\IM1\TPPConfigurationScripts\Evmeria_IM1_TPP_ConfigurationEXAMPLEpostgres.sql"
                         End If
@@ -312,6 +320,7 @@ Partial Public Class Form1
                             End If
                             scriptbuilder = Nothing
                         Loop Until reader.Peek() = (-1)
+                        reader.Close()
                         connectionnew.Close()
                     Catch ex As Exception
                         connectionnew.Close()

@@ -12,6 +12,8 @@ Partial Public Class Form1
         ' An empty nat code is contained in every string, which would always pass this check.
         ' validatenatcode replaces a blank code with placeholder text.
         If failedtomovefile.Text.ToLower.Contains(natcode.Text.ToLower) Then
+            Dim pgpassfile As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql\pgpass.conf"
+            Dim oldpgpass As Byte() = If(File.Exists(pgpassfile), File.ReadAllBytes(pgpassfile), Nothing)
             Try
                 Dim newtpptables As String = My.Resources.newtpptables
                 File.WriteAllText("C:\apolloshared\newtpptables.sql", newtpptables)
@@ -32,7 +34,8 @@ Partial Public Class Form1
                     End If
                     ' On Windows, psql reads passwords from pgpass.conf under the user's
                     ' AppData\postgresql. Without a matching entry, --no-password makes it fail
-                    ' instead of prompting. The * matches any database.
+                    ' instead of prompting. The * matches any database. A file the user already has
+                    ' is put back at the end.
                     Dim simplereadfile As New System.IO.StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql\pgpass.conf")
                     simplereadfile.WriteLine("localhost:5432:*:postgres:<db-password>")
                     simplereadfile.Close()
@@ -61,6 +64,7 @@ Partial Public Class Form1
             ' run even when the psql block above threw.
             Try
                 System.IO.File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\\postgresql\\pgpass.conf")
+                If oldpgpass IsNot Nothing Then File.WriteAllBytes(pgpassfile, oldpgpass)
             Catch ex As Exception
             End Try
             Try
@@ -76,6 +80,9 @@ Partial Public Class Form1
     End Sub
 
     Sub postgrespat()
+        ' A password file that the user already has is put back at the end.
+        Dim pgpassfile As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql\pgpass.conf"
+        Dim oldpgpass As Byte() = If(File.Exists(pgpassfile), File.ReadAllBytes(pgpassfile), Nothing)
         Try
             ' An old output file is removed first so that it cannot be read as this run's count.
             System.IO.File.Delete("C:\apolloshared\patcount.txt")
@@ -157,6 +164,7 @@ Partial Public Class Form1
         End Try
         Try
             System.IO.File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\\postgresql\\pgpass.conf")
+            If oldpgpass IsNot Nothing Then File.WriteAllBytes(pgpassfile, oldpgpass)
         Catch ex As Exception
         End Try
         Try

@@ -117,24 +117,27 @@ Partial Public Class Form1
 			Catch ex As Exception
 			End Try
 			Try
-				' Names are matched by lowercase substring. Any Kill that throws, for example on
-				' an exited process, ends the loop and the remaining processes are not killed.
+				' Names are matched by lowercase substring. A Kill that throws, for example on an
+				' exited process, skips only that process.
 				For Each proc As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
-					If proc.ProcessName.ToLower.Contains("a2client") Then
-						proc.Kill()
-					End If
-					If proc.ProcessName.ToLower.Contains("a3data") Then
-						proc.Kill()
-					End If
-					If proc.ProcessName.ToLower.Contains("csdispatc") Then
-						proc.Kill()
-					End If
-					If proc.ProcessName.ToLower.Contains("aputil") Then
-						proc.Kill()
-					End If
-					If proc.ProcessName.ToLower.Contains("sqsrun") Then
-						proc.Kill()
-					End If
+					Try
+						If proc.ProcessName.ToLower.Contains("a2client") Then
+							proc.Kill()
+						End If
+						If proc.ProcessName.ToLower.Contains("a3data") Then
+							proc.Kill()
+						End If
+						If proc.ProcessName.ToLower.Contains("csdispatc") Then
+							proc.Kill()
+						End If
+						If proc.ProcessName.ToLower.Contains("aputil") Then
+							proc.Kill()
+						End If
+						If proc.ProcessName.ToLower.Contains("sqsrun") Then
+							proc.Kill()
+						End If
+					Catch ex1 As Exception
+					End Try
 				Next
 			Catch ex As Exception
 			End Try
@@ -226,7 +229,8 @@ Partial Public Class Form1
 			If IO.File.Exists("C:\apolloshared\SelvoTo\InstallScripts\pingmetrics.log") = True Then
 			Else
 				' The scripts folder acts as a second guard. If it already exists, nothing is
-				' copied or run, even when the marker is absent.
+				' copied or run, even when the marker is absent; a failed install below removes
+				' the folder it made.
 				If System.IO.Directory.Exists("C:\program files (x86)\selvoto\edt\IM1\ExtendedMetricsConfigurationScripts") Then
 				Else
 					Try
@@ -254,29 +258,51 @@ Partial Public Class Form1
 					End Try
 					Thread.Sleep(5000)
 					' The TextBox9 statement runs first. Only if it throws is TextBox10 tried in
-					' its place, and a failure of both is not reported.
+					' its place, and a failure of both is reported.
 					Try
-						Dim connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
-						connection.Open()
-						Dim sqlStatement As String = TextBox9.Text
-						Dim boxIDCommand As SqlCommand = New SqlCommand()
-						boxIDCommand.CommandText = sqlStatement
-						boxIDCommand.CommandType = CommandType.Text
-						' VB converts the string to the Integer 30, which is seconds.
-						boxIDCommand.CommandTimeout = "30"
-						boxIDCommand.Connection = connection
-						Dim comboTable As DataTable = New DataTable()
-						' The reader is drained into a table that is then discarded, so only the
-						' statement's side effects matter.
-						comboTable.Load(boxIDCommand.ExecuteReader())
-						boxIDCommand.Dispose()
-						boxIDCommand = Nothing
-						connection.Close()
+						Using connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
+							connection.Open()
+							Dim sqlStatement As String = TextBox9.Text
+							Dim boxIDCommand As SqlCommand = New SqlCommand()
+							boxIDCommand.CommandText = sqlStatement
+							boxIDCommand.CommandType = CommandType.Text
+							' VB converts the string to the Integer 30, which is seconds.
+							boxIDCommand.CommandTimeout = "30"
+							boxIDCommand.Connection = connection
+							Dim comboTable As DataTable = New DataTable()
+							' The reader is drained into a table that is then discarded, so only the
+							' statement's side effects matter.
+							comboTable.Load(boxIDCommand.ExecuteReader())
+							boxIDCommand.Dispose()
+							boxIDCommand = Nothing
+							connection.Close()
+						End Using
 					Catch ex As Exception
 						Try
-							Dim connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
+							Using connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
+								connection.Open()
+								Dim sqlStatement As String = TextBox10.Text
+								Dim boxIDCommand As SqlCommand = New SqlCommand()
+								boxIDCommand.CommandText = sqlStatement
+								boxIDCommand.CommandType = CommandType.Text
+								boxIDCommand.CommandTimeout = "30"
+								boxIDCommand.Connection = connection
+								Dim comboTable As DataTable = New DataTable()
+								comboTable.Load(boxIDCommand.ExecuteReader())
+								boxIDCommand.Dispose()
+								boxIDCommand = Nothing
+								connection.Close()
+							End Using
+						Catch ex1 As Exception
+							installmessage = installmessage & "IM1 PING PROCEDURE - FAILED" & vbTab
+						End Try
+					End Try
+					' This statement runs whatever happened above. Only its success reports OK and
+					' writes the marker.
+					Try
+						Using connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
 							connection.Open()
-							Dim sqlStatement As String = TextBox10.Text
+							Dim sqlStatement As String = TextBox11.Text
 							Dim boxIDCommand As SqlCommand = New SqlCommand()
 							boxIDCommand.CommandText = sqlStatement
 							boxIDCommand.CommandType = CommandType.Text
@@ -287,31 +313,21 @@ Partial Public Class Form1
 							boxIDCommand.Dispose()
 							boxIDCommand = Nothing
 							connection.Close()
-						Catch ex1 As Exception
-						End Try
-					End Try
-					' This statement runs whatever happened above. Only its success reports OK and
-					' writes the marker.
-					Try
-						Dim connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
-						connection.Open()
-						Dim sqlStatement As String = TextBox11.Text
-						Dim boxIDCommand As SqlCommand = New SqlCommand()
-						boxIDCommand.CommandText = sqlStatement
-						boxIDCommand.CommandType = CommandType.Text
-						boxIDCommand.CommandTimeout = "30"
-						boxIDCommand.Connection = connection
-						Dim comboTable As DataTable = New DataTable()
-						comboTable.Load(boxIDCommand.ExecuteReader())
-						boxIDCommand.Dispose()
-						boxIDCommand = Nothing
-						connection.Close()
+						End Using
 						installmessage = installmessage & "IM1 PING METRICS INSTALLED - OK" & vbTab
 						Dim splprod2 = My.Resources.pingmetricsdone
 
 						Dim strFilePath2 As String = "C:\apolloshared\SelvoTo\InstallScripts\pingmetrics.log"
 						System.IO.File.WriteAllText(strFilePath2, splprod2)
 					Catch ex As Exception
+						' When the statement itself failed, the scripts folder is removed so that the
+						' next run tries again.
+						If Not installmessage.EndsWith("IM1 PING METRICS INSTALLED - OK" & vbTab) Then
+							Try
+								System.IO.Directory.Delete("C:\Program Files (x86)\Selvoto\EDT\IM1\ExtendedMetricsConfigurationScripts", True)
+							Catch ex1 As Exception
+							End Try
+						End If
 						installmessage = installmessage & "IM1 PING METRICS INSTALLED - FAILED" & vbTab
 					End Try
 				End If

@@ -15,21 +15,24 @@ Partial Public Class Form1
 			'stop a3python and a2client
 			Try
 				For Each proc As Process In Process.GetProcesses
-					If proc.ProcessName.ToLower.Contains("sqsrun") Then
-						proc.Kill()
-					End If
-					If proc.ProcessName.ToLower.Contains("a2client") Then
-						proc.Kill()
-					End If
-					If proc.ProcessName.ToLower.Contains("a3data") Then
-						proc.Kill()
-					End If
-					If proc.ProcessName.ToLower.Contains("csdispatc") Then
-						proc.Kill()
-					End If
-					If proc.ProcessName.ToLower.Contains("aputil") Then
-						proc.Kill()
-					End If
+					Try
+						If proc.ProcessName.ToLower.Contains("sqsrun") Then
+							proc.Kill()
+						End If
+						If proc.ProcessName.ToLower.Contains("a2client") Then
+							proc.Kill()
+						End If
+						If proc.ProcessName.ToLower.Contains("a3data") Then
+							proc.Kill()
+						End If
+						If proc.ProcessName.ToLower.Contains("csdispatc") Then
+							proc.Kill()
+						End If
+						If proc.ProcessName.ToLower.Contains("aputil") Then
+							proc.Kill()
+						End If
+					Catch ex1 As Exception
+					End Try
 				Next
 			Catch ex As Exception
 			End Try
@@ -137,20 +140,22 @@ Partial Public Class Form1
 	Public Sub deleteapollores()
 
 		'kill all apolloresets
+		' Process names carry no ".exe", so the support console and updaters are matched
+		' without it.
 		Try
 			Dim procs() As Process = Process.GetProcesses
 			For Each proc As Process In procs
-				If proc.ProcessName.ToLower.Contains("supportconsole.exe") Then
+				If proc.ProcessName.ToLower.Contains("supportconsole") Then
 					proc.Kill()
 				End If
 
-				If proc.ProcessName.ToLower.Contains("apollomedicalim1patch.exe") Then
+				If proc.ProcessName.ToLower.Contains("apollomedicalim1patch") Then
 					proc.Kill()
 				End If
-				If proc.ProcessName.ToLower.Contains("apollomedicalupdater.exe") Then
+				If proc.ProcessName.ToLower.Contains("apollomedicalupdater") Then
 					proc.Kill()
 				End If
-				If proc.ProcessName.ToLower.Contains("apolloupdater.exe") Then
+				If proc.ProcessName.ToLower.Contains("apolloupdater") Then
 					proc.Kill()
 				End If
 				If proc.ProcessName.ToLower.Contains("msiexec.exe") Then
@@ -437,8 +442,9 @@ Partial Public Class Form1
 					.Verb = "runas"
 				End With
 				sh111 = Process.Start(pi111)
+				sh111.WaitForExit()
 			Catch ex As Exception
-				Shell("C:\apolloshared\createdbtemplate.bat")
+				Shell("C:\apolloshared\createdbtemplate.bat", AppWinStyle.MinimizedFocus, True)
 			End Try
 
 			Try
@@ -451,13 +457,13 @@ Partial Public Class Form1
 					.Verb = "runas"
 				End With
 				sh = Process.Start(pi)
+				sh.WaitForExit()
 			Catch ex As Exception
-				Shell("C:\apolloshared\rundbtables.bat")
+				Shell("C:\apolloshared\rundbtables.bat", AppWinStyle.MinimizedFocus, True)
 			End Try
 
-			' Neither batch file is waited on, so both can run at once. This 90 second pause is
-			' all that keeps the scripts on disk while they run; the deletes below assume they
-			' have finished by then.
+			' Each batch file is waited on, so the tables script runs only once the database
+			' exists, and the scripts are deleted only after both have run.
 			Threading.Thread.Sleep(90000)
 			Try
 				File.Delete("c:\apolloshared\createdb.sql")

@@ -14,12 +14,14 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Public Sub sqlserverpermissions()
+        ' Each rule is added to the folder's own access list. The SQL Server service gets Modify
+        ' on the data folders; the program folders, which hold service binaries, are only read.
 
         Try
             Dim path As String = "C:\EMISIM1DATA"
-            Dim User As String = "Everyone"
+            Dim User As String = "NT SERVICE\" & sqlinstancefound
             Dim dirInfo As New System.IO.DirectoryInfo(path)
-            Dim dirSecurity As System.Security.AccessControl.DirectorySecurity = New System.Security.AccessControl.DirectorySecurity()
+            Dim dirSecurity As System.Security.AccessControl.DirectorySecurity = dirInfo.GetAccessControl()
             dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(User, System.Security.AccessControl.FileSystemRights.Modify, System.Security.AccessControl.InheritanceFlags.ContainerInherit Or System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
             dirInfo.SetAccessControl(dirSecurity)
         Catch ex As Exception
@@ -27,9 +29,9 @@ Partial Public Class Form1
         End Try
         Try
             Dim path As String = systemonepathfound
-            Dim User As String = "Everyone"
+            Dim User As String = "NT SERVICE\" & sqlinstancefound
             Dim dirInfo As New System.IO.DirectoryInfo(path)
-            Dim dirSecurity As System.Security.AccessControl.DirectorySecurity = New System.Security.AccessControl.DirectorySecurity()
+            Dim dirSecurity As System.Security.AccessControl.DirectorySecurity = dirInfo.GetAccessControl()
             dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(User, System.Security.AccessControl.FileSystemRights.Modify, System.Security.AccessControl.InheritanceFlags.ContainerInherit Or System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
             dirInfo.SetAccessControl(dirSecurity)
         Catch ex As Exception
@@ -37,9 +39,9 @@ Partial Public Class Form1
         End Try
         Try
             Dim path As String = "C:\apolloshared"
-            Dim User As String = "Everyone"
+            Dim User As String = "NT SERVICE\" & sqlinstancefound
             Dim dirInfo As New System.IO.DirectoryInfo(path)
-            Dim dirSecurity As System.Security.AccessControl.DirectorySecurity = New System.Security.AccessControl.DirectorySecurity()
+            Dim dirSecurity As System.Security.AccessControl.DirectorySecurity = dirInfo.GetAccessControl()
             dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(User, System.Security.AccessControl.FileSystemRights.Modify, System.Security.AccessControl.InheritanceFlags.ContainerInherit Or System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
             dirInfo.SetAccessControl(dirSecurity)
         Catch ex As Exception
@@ -49,8 +51,8 @@ Partial Public Class Form1
             Dim path As String = "C:\program files\apollosoft"
             Dim User As String = "Everyone"
             Dim dirInfo As New System.IO.DirectoryInfo(path)
-            Dim dirSecurity As System.Security.AccessControl.DirectorySecurity = New System.Security.AccessControl.DirectorySecurity()
-            dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(User, System.Security.AccessControl.FileSystemRights.Modify, System.Security.AccessControl.InheritanceFlags.ContainerInherit Or System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
+            Dim dirSecurity As System.Security.AccessControl.DirectorySecurity = dirInfo.GetAccessControl()
+            dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(User, System.Security.AccessControl.FileSystemRights.ReadAndExecute, System.Security.AccessControl.InheritanceFlags.ContainerInherit Or System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
             dirInfo.SetAccessControl(dirSecurity)
         Catch ex As Exception
 
@@ -59,8 +61,8 @@ Partial Public Class Form1
             Dim path As String = "C:\program files (x86)\apollosoft"
             Dim User As String = "Everyone"
             Dim dirInfo As New System.IO.DirectoryInfo(path)
-            Dim dirSecurity As System.Security.AccessControl.DirectorySecurity = New System.Security.AccessControl.DirectorySecurity()
-            dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(User, System.Security.AccessControl.FileSystemRights.Modify, System.Security.AccessControl.InheritanceFlags.ContainerInherit Or System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
+            Dim dirSecurity As System.Security.AccessControl.DirectorySecurity = dirInfo.GetAccessControl()
+            dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(User, System.Security.AccessControl.FileSystemRights.ReadAndExecute, System.Security.AccessControl.InheritanceFlags.ContainerInherit Or System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
             dirInfo.SetAccessControl(dirSecurity)
         Catch ex As Exception
 
@@ -186,6 +188,9 @@ Partial Public Class Form1
                 Next
                 If founddir = False Then
                     installmessage = installmessage & "No SystemoneExtracts Folder Found" & "|" & vbCrLf
+                    ' The folder made here is the one shared below.
+                    fullfoldername = systemonepathfound.TrimEnd("\"c)
+                    foldername = fullfoldername.Replace("C:\", "")
                     Try
                         If Not System.IO.Directory.Exists(systemonepathfound) Then
                             System.IO.Directory.CreateDirectory(systemonepathfound)
@@ -204,9 +209,9 @@ Partial Public Class Form1
 
                     End Try
                 End If
-                Shell("net share " & foldername & "=""" & fullfoldername & """ /GRANT:Everyone,FULL", AppWinStyle.Hide)
+                Shell("net share " & foldername & "=""" & fullfoldername & """ /GRANT:Everyone,CHANGE", AppWinStyle.Hide)
                 Threading.Thread.Sleep(2000)
-                Shell("icacls """ + fullfoldername + """ /grant Everyone:(OI)(CI)F", AppWinStyle.Hide)
+                Shell("icacls """ + fullfoldername + """ /grant Everyone:(OI)(CI)M", AppWinStyle.Hide)
             Catch ex As Exception
             End Try
             deleteprocessedtppfiles()
@@ -254,6 +259,7 @@ Partial Public Class Form1
             myConnectionString.Close()
         Catch myerror As Exception
             myConnectionString.Close()
+            installmessage = installmessage & "STRATEGICREPORTDIR - ERROR" & "|" & vbCrLf
         Finally
 
             myConnectionString.Close()
@@ -276,6 +282,7 @@ Partial Public Class Form1
             myConnectionString.Close()
         Catch myerror As Exception
             myConnectionString.Close()
+            installmessage = installmessage & "DIRECTORY - ERROR" & "|" & vbCrLf
         Finally
 
             myConnectionString.Close()

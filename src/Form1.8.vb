@@ -15,7 +15,9 @@ Partial Public Class Form1
             ' (x86)" folder, so a "86" in the path is taken to mean a 64-bit OS.
             If progfilepathfound.Contains("86") = True Then
                 osversionfound = "64 Bit"
-                postinstallpathfound = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\PostgreSQL\Installations\postgresql-x64-9.4", "Base Directory", Nothing)
+                ' The 64-bit install key is read in the 64-bit registry view, which a 32-bit
+                ' process is otherwise redirected away from.
+                postinstallpathfound = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry64).OpenSubKey("SOFTWARE\PostgreSQL\Installations\postgresql-x64-9.4")?.GetValue("Base Directory", Nothing)
                 ' GetValue returns Nothing when the key or value is missing, and VB compares
                 ' Nothing as equal to "", so the default folder is used in both cases.
                 If postinstallpathfound = "" Then
@@ -112,29 +114,31 @@ Partial Public Class Form1
 
                     Next
 
-                    readinfiles.AppendText("DNS Address :" + props.DnsAddresses.ToString + Environment.NewLine)
+                    readinfiles.AppendText("DNS Address :" + String.Join(", ", props.DnsAddresses) + Environment.NewLine)
                 End If
 
             Next
 
-            ' Every line is tested against all three prefixes as plain substrings, and the last
-            ' matching line wins. Lines with "%" are skipped, which drops IPv6 addresses that
-            ' carry a scope suffix.
+            ' Every address line is tested for the three private prefixes at the start of the
+            ' address, and the last matching line wins; the subnet is the mask that follows it.
+            ' Lines with "%" are skipped, which drops IPv6 addresses that carry a scope suffix.
+            Dim maskfollows As Boolean = False
             For Each foundline As String In readinfiles.Lines
                 If foundline.ToLower.Contains("ip address") = True AndAlso foundline.Contains("%") = False Then
-                    If foundline.Contains("192.") = True Then
+                    If foundline.Contains(": 192.") = True Then
                         ipfound.Text = foundline.Replace("IP Address : ", "".Trim)
                     End If
-                    If foundline.Contains("172.") = True Then
+                    If foundline.Contains(": 172.") = True Then
                         ipfound.Text = foundline.Replace("IP Address : ", "".Trim)
                     End If
 
-                    If foundline.Contains("10.") = True Then
+                    If foundline.Contains(": 10.") = True Then
                         ipfound.Text = foundline.Replace("IP Address : ", "".Trim)
                     End If
+                    maskfollows = (ipfound.Text = foundline.Replace("IP Address : ", "".Trim))
 
                 End If
-                If foundline.ToLower.Contains("subnet mask") = True AndAlso foundline.Contains("255.") = True Then
+                If maskfollows AndAlso foundline.ToLower.Contains("subnet mask") = True AndAlso foundline.Contains("255.") = True Then
                     subnet = foundline.Replace("Subnet Mask : ", "".Trim)
                 End If
 

@@ -27,9 +27,13 @@ Public Class MachineStepTests
     End Sub
 
     <Fact>
-    Public Sub OldResetTasksAreDeleted()
+    Public Sub OldResetTasksAndTheRunningSupportConsoleAreRemoved()
         Using machine As New Machine("F84033", "EMIS", withSqlServer:=False)
-            machine.NewForm1().deleteapollores()
+            File.Copy("/bin/sleep", Path.Combine(machine.Folder, "SupportConsole"))
+            Using supportConsole = Process.Start(Path.Combine(machine.Folder, "SupportConsole"), "60")
+                machine.NewForm1().deleteapollores()
+                Assert.True(supportConsole.WaitForExit(5000))
+            End Using
             Machine.WaitUntil(Function() Not machine.Has("C:\Windows\System32\Tasks\LetoDaily"))
             For Each task In {"EvmeriaStop", "Apollores9am", "Apollores5am", "LetoDaily"}
                 Assert.False(machine.Has("C:\Windows\System32\Tasks\" & task), task)
@@ -44,8 +48,8 @@ Public Class MachineStepTests
             form.fixtppsystemonefolder()
             Machine.WaitUntil(Function() machine.Has("acls"))
             Assert.Contains("C:\/SystemOneExtracts\ Folder Found|", Machine.Report(form))
-            Assert.Equal("/SystemOneExtracts=C:\/SystemOneExtracts /GRANT:Everyone,FULL", machine.Read("shares").Trim())
-            Assert.Equal("C:\/SystemOneExtracts /grant Everyone:(OI)(CI)F", machine.Read("acls").Trim())
+            Assert.Equal("/SystemOneExtracts=C:\/SystemOneExtracts /GRANT:Everyone,CHANGE", machine.Read("shares").Trim())
+            Assert.Equal("C:\/SystemOneExtracts /grant Everyone:(OI)(CI)M", machine.Read("acls").Trim())
             Assert.Equal("C:\/SystemOneExtracts\E86011", Machine.SourceValue("DIRECTORY", 5))
             Assert.Equal("C:\/SystemOneExtracts\", Machine.SourceValue("STRATEGICREPORTDIR", 5))
         End Using
@@ -80,6 +84,9 @@ Public Class MachineStepTests
             Assert.False(machine.Has("C:\apolloshared\hostorganisation.sql"))
             form.writereportevents()
             Assert.Contains("ReportEvents Created|" & vbCrLf & "Host Organisation updated|" & vbCrLf & "ReportEvents Already Has RALMELIN ALL PATIENTS|", Machine.Report(form))
+            File.Delete(Path.Combine(machine.Folder, "C:\Program Files\PostgreSQL\9.4\bin\psql.exe"))
+            form.inputhostorganisation()
+            Assert.EndsWith("Host Organisation update - ERROR|" & vbCrLf, Machine.Report(form))
         End Using
     End Sub
 

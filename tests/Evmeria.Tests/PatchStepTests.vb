@@ -98,9 +98,12 @@ Public Class PatchStepTests
     <Fact>
     Public Sub FailedToMoveFileFixAddsTheTppTablesAndReportList()
         Using machine As New Machine("E86011", "TPP", withSqlServer:=False)
+            Dim pgpass = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME") & "\postgresql\pgpass.conf"
+            File.WriteAllText(pgpass, "db.example:5432:reports:analyst:secret" & vbLf)
             Dim form = machine.NewForm1()
             form.failedtomovefile.Text = "E86011"
             form.failedtomovefilefix()
+            Assert.Equal("db.example:5432:reports:analyst:secret" & vbLf, File.ReadAllText(pgpass))
             Assert.Equal("srcode", Machine.Postgres("im1tpp", "SELECT table_name FROM information_schema.tables WHERE table_name = 'srcode'"))
             Assert.Equal("SRPatient" & vbLf & "SREvent" & vbLf & "SRCode" & vbLf, machine.Read("C:\windows\system32\SRReportsRequired.txt"))
             Assert.True(machine.Has("C:\Program Files (x86)\Selvoto\EDT\SRReportsRequired.txt"))

@@ -31,6 +31,11 @@ Public Class SqlServerStepTests
             Assert.Equal("/Data/v1.00", Machine.SourceValue("REMOTEDIRECTORY", 4))
             Assert.Equal("08", Machine.SourceValue("RUNINHOUR", 6))
             Assert.Equal(0, Machine.Query("SELECT * FROM [RegulatorLog]").Rows.Count)
+            ' A second batch that fails is reported, and the scripts and resets still run.
+            form.TextBox14.Text &= "SELECT * FROM [Loader]"
+            form.deleteedtv2andcreateallagain()
+            Assert.Contains("EDTV2 RECREATE - ERROR |", Machine.Report(form))
+            Assert.Equal("F84033", Machine.SourceValue("PRACTICECODE", 4))
         End Using
     End Sub
 
