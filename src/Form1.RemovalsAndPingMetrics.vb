@@ -92,8 +92,8 @@ Partial Public Class Form1
 		For Each line In stopa3regulator.Lines
 			' Both the site code and this machine's name must appear on the same line. One such
 			' line is enough, and later lines cannot clear the match.
-			If line.toLower.contains(natcode.Text.ToLower) = True Then
-				If line.toLower.contains(Environment.MACHINENAME.ToString.ToLower) Then
+			If line.ToLower.Contains(natcode.Text.ToLower) = True Then
+				If line.ToLower.Contains(Environment.MachineName.ToLower) Then
 					match = 1
 				End If
 			End If
@@ -142,15 +142,15 @@ Partial Public Class Form1
 			Catch ex As Exception
 			End Try
 			Try
-				serviceCONTROLLER2.MachineName = Environment.MACHINENAME.ToString
+				ServiceController2.MachineName = Environment.MachineName
 				ServiceController2.ServiceName = "A3Client"
 				ServiceController2.Refresh()
 
 				' Stop only requests the stop and does not wait for it. The sweep below kills
 				' processes still running.
-				If serviceCONTROLLER2.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
+				If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
 					Try
-						serviceCONTROLLER2.Stop()
+						ServiceController2.Stop()
 						Try
 							For Each proc As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
 								If proc.ProcessName.ToLower.Contains("a2client") Then
@@ -337,14 +337,14 @@ Partial Public Class Form1
 
 	Public Sub startleto()
 		Try
-			serviceCONTROLLER2.MachineName = Environment.MACHINENAME.ToString
-			serviceCONTROLLER2.ServiceName = "Evmeria Leto"
-			serviceCONTROLLER2.Refresh()
+			ServiceController2.MachineName = Environment.MachineName
+			ServiceController2.ServiceName = "Evmeria Leto"
+			ServiceController2.Refresh()
 
 			' Errors from Start itself are swallowed here and do not reach the sc fallback.
-			If serviceCONTROLLER2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
+			If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
 				Try
-					serviceCONTROLLER2.Start()
+					ServiceController2.Start()
 				Catch ex As Exception
 				End Try
 			End If
@@ -357,14 +357,14 @@ Partial Public Class Form1
 
 	Public Sub stopleto()
 		Try
-			serviceCONTROLLER2.MachineName = Environment.MACHINENAME.ToString
-			serviceCONTROLLER2.ServiceName = "Evmeria Leto"
-			serviceCONTROLLER2.Refresh()
+			ServiceController2.MachineName = Environment.MachineName
+			ServiceController2.ServiceName = "Evmeria Leto"
+			ServiceController2.Refresh()
 
-			If serviceCONTROLLER2.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
+			If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
 				Try
 					' Stop does not wait, so leftover service processes are killed by name below.
-					serviceCONTROLLER2.Stop()
+					ServiceController2.Stop()
 				Catch ex As Exception
 				End Try
 				Try
