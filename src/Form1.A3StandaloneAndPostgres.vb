@@ -39,7 +39,7 @@ Partial Public Class Form1
 
 			Try
 				' Set the machine and service name
-				ServiceController2.MachineName = Environment.MachineName.ToString
+				ServiceController2.MachineName = Environment.MachineName
 				ServiceController2.ServiceName = "A3Client"
 				'get latest
 				ServiceController2.Refresh()
@@ -306,7 +306,7 @@ Partial Public Class Form1
 	Public Sub startpostgres()
 		'if posrgres isnt running, start it
 		Try
-			ServiceController2.MachineName = Environment.MachineName.ToString
+			ServiceController2.MachineName = Environment.MachineName
 			' postgresservicenamefound must already hold the service name. Otherwise the exception
 			' is swallowed and nothing is started.
 			ServiceController2.ServiceName = postgresservicenamefound
@@ -343,7 +343,7 @@ Partial Public Class Form1
 	Public Sub stoppostgres()
 		Try
 			' Set the machine and service name
-			ServiceController2.MachineName = Environment.MachineName.ToString
+			ServiceController2.MachineName = Environment.MachineName
 			ServiceController2.ServiceName = postgresservicenamefound
 
 			'get latest

@@ -123,7 +123,7 @@ Partial Public Class Form1
                 ' The path contains spaces, so it is quoted and run through cmd /C. The result is
                 ' /C "C:\Program Files\PostgreSQL\9.4\bin\psql.exe" -h localhost -d im1web -U
                 ' postgres -f C:\apolloshared\emisr2.sql --no-password
-                Dim arg As String = Convert.ToString("/C " & Chr(34)) + pathtopsql & Chr(34) & " -h localhost -d im1web" & " -U postgres -f C:\apolloshared\emisr2.sql --no-password"
+                Dim arg As String = "/C " & Chr(34) & pathtopsql & Chr(34) & " -h localhost -d im1web" & " -U postgres -f C:\apolloshared\emisr2.sql --no-password"
                 sqlinfo.WindowStyle = ProcessWindowStyle.Hidden
                 sqlinfo.FileName = "cmd.exe"
                 sqlinfo.Arguments = arg

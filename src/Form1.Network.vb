@@ -10,7 +10,7 @@ Partial Public Class Form1
     Sub getprogfilepath()
         Try
             ' The path ends with a backslash so that "Apollosoft\" can be appended directly.
-            progfilepathfound = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) + "\".ToString.Trim
+            progfilepathfound = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) + "\"
             ' For a 32-bit process on 64-bit Windows, ProgramFiles returns the "Program Files
             ' (x86)" folder, so a "86" in the path is taken to mean a 64-bit OS.
             If progfilepathfound.Contains("86") = True Then
@@ -60,8 +60,8 @@ Partial Public Class Form1
         End Try
         Dim hoststring, userstring As String
         Try
-            hoststring = (Environment.MachineName).ToString
-            userstring = (Environment.UserName.ToString)
+            hoststring = Environment.MachineName
+            userstring = Environment.UserName
             ' Each report entry ends with "|" and a newline.
             installmessage = installmessage & "HOST NAME - " & hoststring & "|" & vbNewLine        'hostname
   
@@ -126,20 +126,20 @@ Partial Public Class Form1
             For Each foundline As String In readinfiles.Lines
                 If foundline.ToLower.Contains("ip address") = True AndAlso foundline.Contains("%") = False Then
                     If foundline.Contains(": 192.") = True Then
-                        ipfound.Text = foundline.Replace("IP Address : ", "".Trim)
+                        ipfound.Text = foundline.Replace("IP Address : ", "")
                     End If
                     If foundline.Contains(": 172.") = True Then
-                        ipfound.Text = foundline.Replace("IP Address : ", "".Trim)
+                        ipfound.Text = foundline.Replace("IP Address : ", "")
                     End If
 
                     If foundline.Contains(": 10.") = True Then
-                        ipfound.Text = foundline.Replace("IP Address : ", "".Trim)
+                        ipfound.Text = foundline.Replace("IP Address : ", "")
                     End If
-                    maskfollows = (ipfound.Text = foundline.Replace("IP Address : ", "".Trim))
+                    maskfollows = (ipfound.Text = foundline.Replace("IP Address : ", ""))
 
                 End If
                 If maskfollows AndAlso foundline.ToLower.Contains("subnet mask") = True AndAlso foundline.Contains("255.") = True Then
-                    subnet = foundline.Replace("Subnet Mask : ", "".Trim)
+                    subnet = foundline.Replace("Subnet Mask : ", "")
                 End If
 
             Next

@@ -48,7 +48,7 @@ Partial Public Class Form1
                     Dim startInfo As New ProcessStartInfo()
                     ' If psql.exe is not at that path, exepath stays empty, cmd gets an empty
                     ' quoted name, and no output file is written.
-                    Dim cmdStrck = Convert.ToString("/C " & Chr(34)) & exepath & Chr(34) & " -h localhost -d im1tpp -U postgres -f C:\apolloshared\newtpptables.sql -o C:\apolloshared\spatcount.txt --no-password"
+                    Dim cmdStrck = "/C " & Chr(34) & exepath & Chr(34) & " -h localhost -d im1tpp -U postgres -f C:\apolloshared\newtpptables.sql -o C:\apolloshared\spatcount.txt --no-password"
                     startInfo.WindowStyle = ProcessWindowStyle.Hidden
                     startInfo.FileName = "cmd.exe"
                     startInfo.Arguments = cmdStrck
@@ -105,7 +105,7 @@ Partial Public Class Form1
                 End If
                 Dim process As New Process()
                 Dim startInfo As New ProcessStartInfo()
-                Dim cmdStrck = Convert.ToString("/C " & Chr(34)) & exepath & Chr(34) & " -h localhost -d im1tpp -U postgres -f C:\apolloshared\count.sql -o C:\apolloshared\patcount.txt --no-password"
+                Dim cmdStrck = "/C " & Chr(34) & exepath & Chr(34) & " -h localhost -d im1tpp -U postgres -f C:\apolloshared\count.sql -o C:\apolloshared\patcount.txt --no-password"
                 startInfo.WindowStyle = ProcessWindowStyle.Hidden
                 startInfo.FileName = "cmd.exe"
                 startInfo.Arguments = cmdStrck
@@ -134,7 +134,7 @@ Partial Public Class Form1
                 End If
                 Dim process As New Process()
                 Dim startInfo As New ProcessStartInfo()
-                Dim cmdStrck = Convert.ToString("/C " & Chr(34)) & exepath & Chr(34) & " -h localhost -d im1web -U postgres -f C:\apolloshared\count.sql -o C:\apolloshared\patcount.txt --no-password"
+                Dim cmdStrck = "/C " & Chr(34) & exepath & Chr(34) & " -h localhost -d im1web -U postgres -f C:\apolloshared\count.sql -o C:\apolloshared\patcount.txt --no-password"
                 startInfo.WindowStyle = ProcessWindowStyle.Hidden
                 startInfo.FileName = "cmd.exe"
                 startInfo.Arguments = cmdStrck
@@ -276,7 +276,7 @@ Partial Public Class Form1
                     ' ServiceController2 is shared by many methods. Each use resets the machine
                     ' and service name and calls Refresh so that Status is current for that
                     ' service.
-                    ServiceController2.MachineName = System.Environment.MachineName.ToString()
+                    ServiceController2.MachineName = System.Environment.MachineName
                     ServiceController2.ServiceName = "A3Client"
                     ServiceController2.Refresh()
                     If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
@@ -295,7 +295,7 @@ Partial Public Class Form1
 
     Sub stopapollomed()
         Try
-            ServiceController2.MachineName = System.Environment.MachineName.ToString()
+            ServiceController2.MachineName = System.Environment.MachineName
             ServiceController2.ServiceName = sqlinstancefound
             ServiceController2.Refresh()
             If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
@@ -310,7 +310,7 @@ Partial Public Class Form1
 
     Sub startapollomed()
         Try
-            ServiceController2.MachineName = System.Environment.MachineName.ToString()
+            ServiceController2.MachineName = System.Environment.MachineName
             ServiceController2.ServiceName = sqlinstancefound
             ServiceController2.Refresh()
             If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
@@ -331,7 +331,7 @@ Partial Public Class Form1
         ' The database and regulator services are only checked where the EDT folder exists.
         If IO.Directory.Exists("C:\Program Files (x86)\Selvoto\EDT") Then
             Try
-                ServiceController2.MachineName = System.Environment.MachineName.ToString()
+                ServiceController2.MachineName = System.Environment.MachineName
                 ServiceController2.ServiceName = sqlinstancefound
                 ServiceController2.Refresh()
                 If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
@@ -340,7 +340,7 @@ Partial Public Class Form1
             Catch ex As Exception
             End Try
             Try
-                ServiceController2.MachineName = System.Environment.MachineName.ToString()
+                ServiceController2.MachineName = System.Environment.MachineName
                 ServiceController2.ServiceName = "EvmeriaRegulator"
                 ServiceController2.Refresh()
                 If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
@@ -352,7 +352,7 @@ Partial Public Class Form1
 
 
         Try
-            ServiceController2.MachineName = System.Environment.MachineName.ToString()
+            ServiceController2.MachineName = System.Environment.MachineName
             ServiceController2.ServiceName = postgresservicenamefound
             ServiceController2.Refresh()
             If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
@@ -362,7 +362,7 @@ Partial Public Class Form1
         End Try
 
         Try
-            ServiceController2.MachineName = System.Environment.MachineName.ToString()
+            ServiceController2.MachineName = System.Environment.MachineName
             ServiceController2.ServiceName = "EvmeriaDataCollection"
             ServiceController2.Refresh()
             If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
@@ -374,7 +374,7 @@ Partial Public Class Form1
         ' The Leto service is only checked when its ini file exists.
         If File.Exists(progfilepathfound & "Selvoto\SQLSuite\LetoPostgreSQL.ini") Then
             Try
-                ServiceController2.MachineName = System.Environment.MachineName.ToString()
+                ServiceController2.MachineName = System.Environment.MachineName
                 ServiceController2.ServiceName = "Evmeria Leto"
                 ServiceController2.Refresh()
                 If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
@@ -413,7 +413,7 @@ Partial Public Class Form1
 
     Sub starta2sftp()
         Try
-            ServiceController2.MachineName = System.Environment.MachineName.ToString()
+            ServiceController2.MachineName = System.Environment.MachineName
             ServiceController2.ServiceName = "EvmeriaDataCollection"
             ServiceController2.Refresh()
             If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Running Then
@@ -428,7 +428,7 @@ Partial Public Class Form1
 
     Sub stopa2sftp()
         Try
-            ServiceController2.MachineName = System.Environment.MachineName.ToString()
+            ServiceController2.MachineName = System.Environment.MachineName
             ServiceController2.ServiceName = "EvmeriaDataCollection"
             ServiceController2.Refresh()
             If ServiceController2.Status <> ServiceProcess.ServiceControllerStatus.Stopped Then
@@ -469,7 +469,7 @@ Partial Public Class Form1
 
     Sub isa3runningasaservice()
         Try
-            ServiceController2.MachineName = System.Environment.MachineName.ToString()
+            ServiceController2.MachineName = System.Environment.MachineName
             ServiceController2.ServiceName = "A3Client"
             ServiceController2.Refresh()
             ' This is set only when the service is running and is never reset here. A value from

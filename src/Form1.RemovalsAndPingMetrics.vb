@@ -266,8 +266,7 @@ Partial Public Class Form1
 							Dim boxIDCommand As SqlCommand = New SqlCommand()
 							boxIDCommand.CommandText = sqlStatement
 							boxIDCommand.CommandType = CommandType.Text
-							' VB converts the string to the Integer 30, which is seconds.
-							boxIDCommand.CommandTimeout = "30"
+							boxIDCommand.CommandTimeout = 30
 							boxIDCommand.Connection = connection
 							Dim comboTable As DataTable = New DataTable()
 							' The reader is drained into a table that is then discarded, so only the
@@ -285,7 +284,7 @@ Partial Public Class Form1
 								Dim boxIDCommand As SqlCommand = New SqlCommand()
 								boxIDCommand.CommandText = sqlStatement
 								boxIDCommand.CommandType = CommandType.Text
-								boxIDCommand.CommandTimeout = "30"
+								boxIDCommand.CommandTimeout = 30
 								boxIDCommand.Connection = connection
 								Dim comboTable As DataTable = New DataTable()
 								comboTable.Load(boxIDCommand.ExecuteReader())
@@ -306,7 +305,7 @@ Partial Public Class Form1
 							Dim boxIDCommand As SqlCommand = New SqlCommand()
 							boxIDCommand.CommandText = sqlStatement
 							boxIDCommand.CommandType = CommandType.Text
-							boxIDCommand.CommandTimeout = "30"
+							boxIDCommand.CommandTimeout = 30
 							boxIDCommand.Connection = connection
 							Dim comboTable As DataTable = New DataTable()
 							comboTable.Load(boxIDCommand.ExecuteReader())

@@ -45,7 +45,7 @@ Partial Public Class Form1
             Dim SQLinstallation As New Process
             Dim sqlstartInfo As New ProcessStartInfo
             Dim argspostgresql As String
-            argspostgresql = Convert.ToString("/C """) & dbin & """ -h localhost -d acrweb -U postgres -f C:\apolloshared\hostorganisation.sql --no-password"
+            argspostgresql = "/C """ & dbin & """ -h localhost -d acrweb -U postgres -f C:\apolloshared\hostorganisation.sql --no-password"
 
             sqlstartInfo.WindowStyle = ProcessWindowStyle.Hidden
             sqlstartInfo.FileName = "cmd.exe"
@@ -159,7 +159,7 @@ Partial Public Class Form1
 
             Dim gogetsqlrunningstatus As Boolean = False
             Try
-                ServiceController2.MachineName = Environment.MachineName.ToString
+                ServiceController2.MachineName = Environment.MachineName
                 ServiceController2.ServiceName = sqlinstancefound
                 ServiceController2.Refresh()
                 If ServiceController2.Status = ServiceProcess.ServiceControllerStatus.Running Then
@@ -186,8 +186,7 @@ Partial Public Class Form1
                     cmdinc = New SqlClient.SqlCommand
                     cmdinc.CommandText = eltwo
                     cmdinc.CommandType = CommandType.Text
-                    ' The string "30" converts implicitly to an Integer of 30 seconds.
-                    cmdinc.CommandTimeout = "30"
+                    cmdinc.CommandTimeout = 30
                     cmdinc.Connection = conincl
                     Dim taparam As New DataTable
                     taparam.Load(cmdinc.ExecuteReader)
@@ -211,7 +210,7 @@ Partial Public Class Form1
                     cmdince = New SqlClient.SqlCommand
                     cmdince.CommandText = eltwoe
                     cmdince.CommandType = CommandType.Text
-                    cmdince.CommandTimeout = "30"
+                    cmdince.CommandTimeout = 30
                     cmdince.Connection = conincll
                     Dim taparame As New DataTable
                     taparame.Load(cmdince.ExecuteReader)
@@ -295,7 +294,7 @@ Partial Public Class Form1
                                 ' example, "A", "GO", "B" gives the batches "A" + CRLF and "B"
                                 ' + CRLF.
                                 If line > "" And line <> "GO" Then
-                                    scriptbuilder.Append(line + Global.Microsoft.VisualBasic.ChrW(13) + Global.Microsoft.VisualBasic.ChrW(10))
+                                    scriptbuilder.Append(line + vbCrLf)
                                 End If
                             Loop Until line = "GO" Or reader.Peek() = (-1)
                             If scriptbuilder.ToString() > "" Then

@@ -94,7 +94,7 @@ Partial Public Class Form1
     End Sub
     Sub startreg()
         Try
-            ServiceController2.MachineName = System.Environment.MachineName.ToString
+            ServiceController2.MachineName = System.Environment.MachineName
             ServiceController2.ServiceName = "EvmeriaRegulator"
             ServiceController2.Refresh()
 
@@ -114,7 +114,7 @@ Partial Public Class Form1
     Sub stopreg()
 
         Try
-            ServiceController2.MachineName = System.Environment.MachineName.ToString
+            ServiceController2.MachineName = System.Environment.MachineName
             ServiceController2.ServiceName = "EvmeriaRegulator"
             ServiceController2.Refresh()
 
@@ -157,11 +157,11 @@ Partial Public Class Form1
 
             RunningServices = System.ServiceProcess.ServiceController.GetServices
             For i = 0 To RunningServices.Length - 1
-                If RunningServices(i).ServiceName.ToString.ToLower.Contains("postgres") = True Then
+                If RunningServices(i).ServiceName.ToLower.Contains("postgres") = True Then
                     postgresservicenamefound = RunningServices(i).ServiceName
                 End If
-                If RunningServices(i).ServiceName.ToString.ToLower.Contains("agent") = False Then
-                    If RunningServices(i).ServiceName.ToString.ToLower.Contains("apollomed") = True Then
+                If RunningServices(i).ServiceName.ToLower.Contains("agent") = False Then
+                    If RunningServices(i).ServiceName.ToLower.Contains("apollomed") = True Then
                         sqlinstancefound = (RunningServices(i).ServiceName)
                     End If
                 End If
