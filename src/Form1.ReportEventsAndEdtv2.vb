@@ -177,55 +177,51 @@ Partial Public Class Form1
                 ' authentication and no Initial Catalog, so it uses the login's default
                 ' database.
                 Dim sqlconnectionstringnotavailable As String = "Data Source=" & Environment.MachineName & "\APOLLOMED;UID=sa;PWD=YOUR_PASSWORD;"
-                Dim conincl As New SqlClient.SqlConnection(sqlconnectionstringnotavailable)
-                Dim cmdinc As SqlClient.SqlCommand
-                Dim eltwo As String
+                Dim deleteconnection As New SqlClient.SqlConnection(sqlconnectionstringnotavailable)
+                Dim deletecommand As SqlClient.SqlCommand
                 Try
-                    conincl.Open()
-                    eltwo = TextBox13.Text
-                    cmdinc = New SqlClient.SqlCommand
-                    cmdinc.CommandText = eltwo
-                    cmdinc.CommandType = CommandType.Text
-                    cmdinc.CommandTimeout = 30
-                    cmdinc.Connection = conincl
-                    Dim taparam As New DataTable
-                    taparam.Load(cmdinc.ExecuteReader)
-                    cmdinc.Dispose()
-                    cmdinc = Nothing
-                    conincl.Close()
+                    deleteconnection.Open()
+                    deletecommand = New SqlClient.SqlCommand
+                    deletecommand.CommandText = TextBox13.Text
+                    deletecommand.CommandType = CommandType.Text
+                    deletecommand.CommandTimeout = 30
+                    deletecommand.Connection = deleteconnection
+                    Dim deleteresults As New DataTable
+                    deleteresults.Load(deletecommand.ExecuteReader)
+                    deletecommand.Dispose()
+                    deletecommand = Nothing
+                    deleteconnection.Close()
                 Catch ex As Exception
-                    conincl.Close()
+                    deleteconnection.Close()
                 Finally
-                    conincl.Close()
+                    deleteconnection.Close()
                 End Try
                 ' The two batches run on separate connections, with 15 seconds between them.
                 System.Threading.Thread.Sleep(15000)
 
-                Dim conincll As New SqlClient.SqlConnection(sqlconnectionstringnotavailable)
-                Dim cmdince As SqlClient.SqlCommand
-                Dim eltwoe As String
+                Dim createconnection As New SqlClient.SqlConnection(sqlconnectionstringnotavailable)
+                Dim createcommand As SqlClient.SqlCommand
                 Try
-                    conincll.Open()
-                    eltwoe = TextBox14.Text
-                    cmdince = New SqlClient.SqlCommand
-                    cmdince.CommandText = eltwoe
-                    cmdince.CommandType = CommandType.Text
-                    cmdince.CommandTimeout = 30
-                    cmdince.Connection = conincll
-                    Dim taparame As New DataTable
-                    taparame.Load(cmdince.ExecuteReader)
-                    cmdince.Dispose()
-                    cmdince = Nothing
-                    conincll.Close()
+                    createconnection.Open()
+                    createcommand = New SqlClient.SqlCommand
+                    createcommand.CommandText = TextBox14.Text
+                    createcommand.CommandType = CommandType.Text
+                    createcommand.CommandTimeout = 30
+                    createcommand.Connection = createconnection
+                    Dim createresults As New DataTable
+                    createresults.Load(createcommand.ExecuteReader)
+                    createcommand.Dispose()
+                    createcommand = Nothing
+                    createconnection.Close()
                     installmessage = installmessage & "EDTV2 RECREATED SUCCESSFULLY |" & ControlChars.NewLine
 
                 Catch ex As Exception
                     ' A failed second batch is reported, and the scripts and SourceConfiguration
                     ' resets below still run.
-                    conincll.Close()
+                    createconnection.Close()
                     installmessage = installmessage & "EDTV2 RECREATE - ERROR |" & ControlChars.NewLine
                 Finally
-                    conincll.Close()
+                    createconnection.Close()
                 End Try
                 System.Threading.Thread.Sleep(5000)
 
@@ -275,14 +271,13 @@ Partial Public Class Form1
                         justpassscripts = "C:\Program Files (x86)\Apollosoft\EDT\IM1\MetricConfigurationScripts\Evmeria_IM1_Metrics_Configuration-RunExample.sql"
 
                     End If
-                    Dim setoff1 As String = justpassscripts
                     Dim connectionnew As SqlConnection = New SqlConnection()
                     connectionnew.ConnectionString = sqlserverstring.Text.Replace("127.0.0.1", Environment.MachineName)
                     Try
                         connectionnew.Open()
                         Dim scriptbuilder As New StringBuilder
                         Dim line As String = ""
-                        Dim reader As StreamReader = New StreamReader(setoff1)
+                        Dim reader As StreamReader = New StreamReader(justpassscripts)
                         Do
                             Dim command As SqlCommand = New SqlCommand
                             scriptbuilder = New StringBuilder
@@ -329,152 +324,152 @@ Partial Public Class Form1
                     System.Threading.Thread.Sleep(2000)
                 Next
 
-                Dim pgserverstring As String = sqlserverstring.Text
-                Dim conlobidxx As New SqlClient.SqlConnection(pgserverstring)
-                Dim pgsqlcomm As String = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value=@practicecode where Name='PRACTICECODE'"
+                Dim connectionString As String = sqlserverstring.Text
+                Dim con As New SqlClient.SqlConnection(connectionString)
+                Dim sqlQuery As String = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value=@practicecode where Name='PRACTICECODE'"
                 Try
-                    conlobidxx.Open()
+                    con.Open()
                     ' Fill runs the UPDATE through the adapter's SelectCommand. No rows come
                     ' back, so the DataSet stays empty. Only the practice code is passed as a
                     ' parameter; every other value below is literal SQL.
-                    Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-                    dataadaptercrs9.SelectCommand.Parameters.AddWithValue("@practicecode", natcode.Text)
-                    Dim dsll9 As New DataSet
-                    dataadaptercrs9.Fill(dsll9, "leto")
-                    dataadaptercrs9.Dispose()
-                    conlobidxx.Close()
+                    Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+                    da.SelectCommand.Parameters.AddWithValue("@practicecode", natcode.Text)
+                    Dim ds As New DataSet
+                    da.Fill(ds, "leto")
+                    da.Dispose()
+                    con.Close()
                 Catch ex As Exception
-                    conlobidxx.Close()
+                    con.Close()
                 Finally
-                    conlobidxx.Close()
+                    con.Close()
                 End Try
                 ' Each update reopens the same connection and has its own Try, so one failing
                 ' update does not stop the next.
-                pgsqlcomm = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value='22' where Name='Port'"
+                sqlQuery = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value='22' where Name='Port'"
                 Try
-                    conlobidxx.Open()
-                    Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-                    Dim dsll9 As New DataSet
-                    dataadaptercrs9.Fill(dsll9, "leto")
-                    dataadaptercrs9.Dispose()
-                    conlobidxx.Close()
+                    con.Open()
+                    Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+                    Dim ds As New DataSet
+                    da.Fill(ds, "leto")
+                    da.Dispose()
+                    con.Close()
                 Catch ex As Exception
-                    conlobidxx.Close()
+                    con.Close()
                 Finally
-                    conlobidxx.Close()
+                    con.Close()
                 End Try
 
 
-                pgsqlcomm = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='SFTPPPKFILEPATH'"
+                sqlQuery = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='SFTPPPKFILEPATH'"
                 Try
-                    conlobidxx.Open()
-                    Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-                    Dim dsll9 As New DataSet
-                    dataadaptercrs9.Fill(dsll9, "leto")
-                    dataadaptercrs9.Dispose()
-                    conlobidxx.Close()
+                    con.Open()
+                    Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+                    Dim ds As New DataSet
+                    da.Fill(ds, "leto")
+                    da.Dispose()
+                    con.Close()
                 Catch ex As Exception
-                    conlobidxx.Close()
+                    con.Close()
                 Finally
-                    conlobidxx.Close()
+                    con.Close()
                 End Try
 
 
-                pgsqlcomm = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='LOCALDESTINATIONDIRECTORY'"
+                sqlQuery = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='LOCALDESTINATIONDIRECTORY'"
                 Try
-                    conlobidxx.Open()
-                    Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-                    Dim dsll9 As New DataSet
-                    dataadaptercrs9.Fill(dsll9, "leto")
-                    dataadaptercrs9.Dispose()
-                    conlobidxx.Close()
+                    con.Open()
+                    Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+                    Dim ds As New DataSet
+                    da.Fill(ds, "leto")
+                    da.Dispose()
+                    con.Close()
                 Catch ex As Exception
-                    conlobidxx.Close()
+                    con.Close()
                 Finally
-                    conlobidxx.Close()
+                    con.Close()
                 End Try
 
-                pgsqlcomm = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='PASSPHRASE'"
+                sqlQuery = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='PASSPHRASE'"
                 Try
-                    conlobidxx.Open()
-                    Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-                    Dim dsll9 As New DataSet
-                    dataadaptercrs9.Fill(dsll9, "leto")
-                    dataadaptercrs9.Dispose()
-                    conlobidxx.Close()
+                    con.Open()
+                    Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+                    Dim ds As New DataSet
+                    da.Fill(ds, "leto")
+                    da.Dispose()
+                    con.Close()
                 Catch ex As Exception
-                    conlobidxx.Close()
+                    con.Close()
                 Finally
-                    conlobidxx.Close()
+                    con.Close()
                 End Try
 
-                pgsqlcomm = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='PASSWORD'"
+                sqlQuery = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='PASSWORD'"
                 Try
-                    conlobidxx.Open()
-                    Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-                    Dim dsll9 As New DataSet
-                    dataadaptercrs9.Fill(dsll9, "leto")
-                    dataadaptercrs9.Dispose()
-                    conlobidxx.Close()
+                    con.Open()
+                    Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+                    Dim ds As New DataSet
+                    da.Fill(ds, "leto")
+                    da.Dispose()
+                    con.Close()
                 Catch ex As Exception
-                    conlobidxx.Close()
+                    con.Close()
                 Finally
-                    conlobidxx.Close()
+                    con.Close()
                 End Try
 
-                pgsqlcomm = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='USERNAME'"
+                sqlQuery = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='USERNAME'"
                 Try
-                    conlobidxx.Open()
-                    Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-                    Dim dsll9 As New DataSet
-                    dataadaptercrs9.Fill(dsll9, "leto")
-                    dataadaptercrs9.Dispose()
-                    conlobidxx.Close()
+                    con.Open()
+                    Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+                    Dim ds As New DataSet
+                    da.Fill(ds, "leto")
+                    da.Dispose()
+                    con.Close()
                 Catch ex As Exception
-                    conlobidxx.Close()
+                    con.Close()
                 Finally
-                    conlobidxx.Close()
+                    con.Close()
                 End Try
 
-                pgsqlcomm = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='AGREEMENTGUID'"
+                sqlQuery = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='AGREEMENTGUID'"
                 Try
-                    conlobidxx.Open()
-                    Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-                    Dim dsll9 As New DataSet
-                    dataadaptercrs9.Fill(dsll9, "leto")
-                    dataadaptercrs9.Dispose()
-                    conlobidxx.Close()
+                    con.Open()
+                    Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+                    Dim ds As New DataSet
+                    da.Fill(ds, "leto")
+                    da.Dispose()
+                    con.Close()
                 Catch ex As Exception
-                    conlobidxx.Close()
+                    con.Close()
                 Finally
-                    conlobidxx.Close()
+                    con.Close()
                 End Try
-                pgsqlcomm = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= '/Data/v1.00' where Name='REMOTEDIRECTORY'"
+                sqlQuery = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= '/Data/v1.00' where Name='REMOTEDIRECTORY'"
                 Try
-                    conlobidxx.Open()
-                    Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-                    Dim dsll9 As New DataSet
-                    dataadaptercrs9.Fill(dsll9, "leto")
-                    dataadaptercrs9.Dispose()
-                    conlobidxx.Close()
+                    con.Open()
+                    Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+                    Dim ds As New DataSet
+                    da.Fill(ds, "leto")
+                    da.Dispose()
+                    con.Close()
                 Catch ex As Exception
-                    conlobidxx.Close()
+                    con.Close()
                 Finally
-                    conlobidxx.Close()
+                    con.Close()
                 End Try
 
-                pgsqlcomm = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='DIRECTORY'"
+                sqlQuery = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value= NULL where Name='DIRECTORY'"
                 Try
-                    conlobidxx.Open()
-                    Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-                    Dim dsll9 As New DataSet
-                    dataadaptercrs9.Fill(dsll9, "leto")
-                    dataadaptercrs9.Dispose()
-                    conlobidxx.Close()
+                    con.Open()
+                    Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+                    Dim ds As New DataSet
+                    da.Fill(ds, "leto")
+                    da.Dispose()
+                    con.Close()
                 Catch ex As Exception
-                    conlobidxx.Close()
+                    con.Close()
                 Finally
-                    conlobidxx.Close()
+                    con.Close()
                 End Try
 
             End If
@@ -487,28 +482,28 @@ Partial Public Class Form1
 
     Sub grabsourceids()
 
-        Dim pgserverstring As String = sqlserverstring.Text
+        Dim connectionString As String = sqlserverstring.Text
 
 
-        Dim conlobidxx As New SqlClient.SqlConnection(pgserverstring)
+        Dim con As New SqlClient.SqlConnection(connectionString)
         ' The column order matters: the scan below reads Name from cell 0 and LoaderTypeID
         ' from cell 1.
-        Dim pgsqlcomm As String = "SELECT [Name],[LoaderTypeID] FROM [EDTV2].[dbo].[Loader]"
+        Dim sqlQuery As String = "SELECT [Name],[LoaderTypeID] FROM [EDTV2].[dbo].[Loader]"
         Try
-            conlobidxx.Open()
-            Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-            Dim dsll9 As New DataSet
-            dataadaptercrs9.Fill(dsll9, "sc")
+            con.Open()
+            Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+            Dim ds As New DataSet
+            da.Fill(ds, "sc")
 
             ' If the query fails, the grid keeps its previous DataSource, and the scan below
             ' runs over those rows instead.
-            sourceconfiggrid.DataSource = dsll9.Tables(0)
-            dataadaptercrs9.Dispose()
-            conlobidxx.Close()
+            sourceconfiggrid.DataSource = ds.Tables(0)
+            da.Dispose()
+            con.Close()
         Catch ex As Exception
-            conlobidxx.Close()
+            con.Close()
         Finally
-            conlobidxx.Close()
+            con.Close()
         End Try
 
 
@@ -545,28 +540,28 @@ Partial Public Class Form1
     End Sub
 
     Sub obtainsourceconfigtable()
-        Dim pgserverstring As String = sqlserverstring.Text
+        Dim connectionString As String = sqlserverstring.Text
 
 
-        Dim conlobidxx As New SqlClient.SqlConnection(pgserverstring)
+        Dim con As New SqlClient.SqlConnection(connectionString)
         ' The listing below reads cells 0 to 3 by position. A table with fewer than four
         ' columns throws on the first row and ends the listing there.
-        Dim pgsqlcomm As String = "SELECT * FROM [EDTV2].[dbo].[SourceConfiguration]"
+        Dim sqlQuery As String = "SELECT * FROM [EDTV2].[dbo].[SourceConfiguration]"
         Try
-            conlobidxx.Open()
-            Dim dataadaptercrs9 As New SqlClient.SqlDataAdapter(pgsqlcomm, conlobidxx)
-            Dim dsll9 As New DataSet
-            dataadaptercrs9.Fill(dsll9, "sc")
+            con.Open()
+            Dim da As New SqlClient.SqlDataAdapter(sqlQuery, con)
+            Dim ds As New DataSet
+            da.Fill(ds, "sc")
 
             ' This replaces any DataSource set by grabsourceids, because both methods share
             ' the one grid.
-            sourceconfiggrid.DataSource = dsll9.Tables(0)
-            dataadaptercrs9.Dispose()
-            conlobidxx.Close()
+            sourceconfiggrid.DataSource = ds.Tables(0)
+            da.Dispose()
+            con.Close()
         Catch ex As Exception
-            conlobidxx.Close()
+            con.Close()
         Finally
-            conlobidxx.Close()
+            con.Close()
         End Try
         installmessage = installmessage & "SourceConfiguration Table" & "|" & ControlChars.NewLine
         Try
