@@ -21,9 +21,9 @@ Partial Public Class Form1
             End Try
 
             Try
-                Dim sRrequired As String = My.Resources.SRReportsRequired
-                File.WriteAllText("C:\windows\system32\SRReportsRequired.txt", sRrequired)
-                File.WriteAllText("C:\Program Files (x86)\Selvoto\EDT\SRReportsRequired.txt", sRrequired)
+                Dim srreportsrequired As String = My.Resources.SRReportsRequired
+                File.WriteAllText("C:\windows\system32\SRReportsRequired.txt", srreportsrequired)
+                File.WriteAllText("C:\Program Files (x86)\Selvoto\EDT\SRReportsRequired.txt", srreportsrequired)
             Catch ex As Exception
             End Try
 
@@ -36,9 +36,9 @@ Partial Public Class Form1
                     ' AppData\postgresql. Without a matching entry, --no-password makes it fail
                     ' instead of prompting. The * matches any database. A file the user already has
                     ' is put back at the end.
-                    Dim simplereadfile As New System.IO.StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql\pgpass.conf")
-                    simplereadfile.WriteLine("localhost:5432:*:postgres:<db-password>")
-                    simplereadfile.Close()
+                    Dim pgpasswriter As New System.IO.StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql\pgpass.conf")
+                    pgpasswriter.WriteLine("localhost:5432:*:postgres:<db-password>")
+                    pgpasswriter.Close()
                     Threading.Thread.Sleep(3000)
                     Dim exepath As String = ""
                     If System.IO.File.Exists("C:\Program Files\PostgreSQL\9.4\bin\psql.exe") Then
@@ -48,10 +48,10 @@ Partial Public Class Form1
                     Dim startInfo As New ProcessStartInfo()
                     ' If psql.exe is not at that path, exepath stays empty, cmd gets an empty
                     ' quoted name, and no output file is written.
-                    Dim cmdStrck = "/C " & Chr(34) & exepath & Chr(34) & " -h localhost -d im1tpp -U postgres -f C:\apolloshared\newtpptables.sql -o C:\apolloshared\spatcount.txt --no-password"
+                    Dim arg = "/C " & Chr(34) & exepath & Chr(34) & " -h localhost -d im1tpp -U postgres -f C:\apolloshared\newtpptables.sql -o C:\apolloshared\spatcount.txt --no-password"
                     startInfo.WindowStyle = ProcessWindowStyle.Hidden
                     startInfo.FileName = "cmd.exe"
-                    startInfo.Arguments = cmdStrck
+                    startInfo.Arguments = arg
                     process.StartInfo = startInfo
                     process.Start()
                     ' This blocks the UI thread until cmd and psql exit. The password and SQL
@@ -95,9 +95,9 @@ Partial Public Class Form1
                 If System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql") = False Then
                     System.IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql")
                 End If
-                Dim simplereadfile As New System.IO.StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql\pgpass.conf")
-                simplereadfile.WriteLine("localhost:5432:*:postgres:<db-password>")
-                simplereadfile.Close()
+                Dim pgpasswriter As New System.IO.StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql\pgpass.conf")
+                pgpasswriter.WriteLine("localhost:5432:*:postgres:<db-password>")
+                pgpasswriter.Close()
                 Threading.Thread.Sleep(3000)
                 Dim exepath As String = ""
                 If System.IO.File.Exists("C:\Program Files\PostgreSQL\9.4\bin\psql.exe") Then
@@ -105,10 +105,10 @@ Partial Public Class Form1
                 End If
                 Dim process As New Process()
                 Dim startInfo As New ProcessStartInfo()
-                Dim cmdStrck = "/C " & Chr(34) & exepath & Chr(34) & " -h localhost -d im1tpp -U postgres -f C:\apolloshared\count.sql -o C:\apolloshared\patcount.txt --no-password"
+                Dim arg = "/C " & Chr(34) & exepath & Chr(34) & " -h localhost -d im1tpp -U postgres -f C:\apolloshared\count.sql -o C:\apolloshared\patcount.txt --no-password"
                 startInfo.WindowStyle = ProcessWindowStyle.Hidden
                 startInfo.FileName = "cmd.exe"
-                startInfo.Arguments = cmdStrck
+                startInfo.Arguments = arg
                 process.StartInfo = startInfo
                 process.Start()
                 process.WaitForExit()
@@ -124,9 +124,9 @@ Partial Public Class Form1
                 If System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql") = False Then
                     System.IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql")
                 End If
-                Dim simplereadfile As New System.IO.StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql\pgpass.conf")
-                simplereadfile.WriteLine("localhost:5432:*:postgres:<db-password>")
-                simplereadfile.Close()
+                Dim pgpasswriter As New System.IO.StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\postgresql\pgpass.conf")
+                pgpasswriter.WriteLine("localhost:5432:*:postgres:<db-password>")
+                pgpasswriter.Close()
                 Threading.Thread.Sleep(3000)
                 Dim exepath As String = ""
                 If System.IO.File.Exists("C:\Program Files\PostgreSQL\9.4\bin\psql.exe") Then
@@ -134,10 +134,10 @@ Partial Public Class Form1
                 End If
                 Dim process As New Process()
                 Dim startInfo As New ProcessStartInfo()
-                Dim cmdStrck = "/C " & Chr(34) & exepath & Chr(34) & " -h localhost -d im1web -U postgres -f C:\apolloshared\count.sql -o C:\apolloshared\patcount.txt --no-password"
+                Dim arg = "/C " & Chr(34) & exepath & Chr(34) & " -h localhost -d im1web -U postgres -f C:\apolloshared\count.sql -o C:\apolloshared\patcount.txt --no-password"
                 startInfo.WindowStyle = ProcessWindowStyle.Hidden
                 startInfo.FileName = "cmd.exe"
-                startInfo.Arguments = cmdStrck
+                startInfo.Arguments = arg
                 process.StartInfo = startInfo
                 process.Start()
                 process.WaitForExit()
@@ -146,11 +146,11 @@ Partial Public Class Form1
         End Try
         Try
             If System.IO.File.Exists("C:\apolloshared\patcount.txt") Then
-                Dim tppdetails As IO.StreamReader
-                tppdetails = New IO.StreamReader("C:\apolloshared\patcount.txt")
+                Dim patcountreader As IO.StreamReader
+                patcountreader = New IO.StreamReader("C:\apolloshared\patcount.txt")
                 ' The textbox is used to split the file into lines, and its earlier Text is lost.
-                readinfiles.Text = tppdetails.ReadToEnd
-                tppdetails.Close()
+                readinfiles.Text = patcountreader.ReadToEnd
+                patcountreader.Close()
                 For Each line In readinfiles.Lines
                     ' Only the first line containing "rows)" is kept, such as a psql footer like
                     ' "(1234 rows)". It is appended as it stands.
@@ -196,10 +196,10 @@ Partial Public Class Form1
         Try
             ' When the INI is missing, a not-found line is added instead of its contents.
             If File.Exists(progfilepathfound & "Selvoto\A3\Practice1\A3DataClient.INI") Then
-                Dim tppdetails As IO.StreamReader
-                tppdetails = New IO.StreamReader(progfilepathfound & "Selvoto\A3\Practice1\A3DataClient.INI")
-                readinfiles.Text = tppdetails.ReadToEnd
-                tppdetails.Close()
+                Dim inireader As IO.StreamReader
+                inireader = New IO.StreamReader(progfilepathfound & "Selvoto\A3\Practice1\A3DataClient.INI")
+                readinfiles.Text = inireader.ReadToEnd
+                inireader.Close()
                 For Each Line In readinfiles.Lines
                     installmessage = installmessage & Line & "|" & vbNewLine
                 Next
@@ -259,16 +259,16 @@ Partial Public Class Form1
                     ' The a3runtimes text is the schedule template. Every "start=" becomes
                     ' "start=05:00:00" and every "end=" becomes "end=20:59:00", wherever they
                     ' appear.
-                    Dim readydate As String = a3runtimes.Text.Replace("start=", "start=" & startruntime & ":00:00").Replace("end=", "end=" & endruntime & ":59:00")
+                    Dim schedule As String = a3runtimes.Text.Replace("start=", "start=" & startruntime & ":00:00").Replace("end=", "end=" & endruntime & ":59:00")
                     ' Only the exact text "PollServerMinutes=360" is changed, so other values or
                     ' spacing stay as they are. The rebuilt schedule goes after the kept lines,
                     ' each of which already ends in a newline.
-                    writenewfile = midstring.Replace("PollServerMinutes=360", "PollServerMinutes=120") & readydate
+                    writenewfile = midstring.Replace("PollServerMinutes=360", "PollServerMinutes=120") & schedule
                     ' This overwrites the INI in full. If the read above throws, control jumps to
                     ' the Catch and the file is left untouched.
-                    Dim newtextile As New StreamWriter(progfilepathfound & "Selvoto\A3\Practice1\A3DataClient.INI")
-                    newtextile.Write(writenewfile)
-                    newtextile.Close()
+                    Dim newinifile As New StreamWriter(progfilepathfound & "Selvoto\A3\Practice1\A3DataClient.INI")
+                    newinifile.Write(writenewfile)
+                    newinifile.Close()
                 Catch ex As Exception
                 End Try
                 Threading.Thread.Sleep(5000)
@@ -386,10 +386,10 @@ Partial Public Class Form1
 
         Try
             Dim A2ClientRunning As Boolean = False
-            Dim runningprocesses6() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcesses
+            Dim runningprocesses() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcesses
             ' Any process whose name contains "a2client" counts. The message is added only when
             ' none is found.
-            For Each process In runningprocesses6
+            For Each process In runningprocesses
                 If process.ProcessName.ToLower.Contains("a2client") Then
                     A2ClientRunning = True
                 End If
@@ -440,8 +440,8 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
         Try
-            Dim runningprocesses6() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcesses
-            For Each process In runningprocesses6
+            Dim runningprocesses() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcesses
+            For Each process In runningprocesses
                 If process.ProcessName.ToLower.Contains("apollodatacollection") Then
                     process.Kill()
                 End If
@@ -451,15 +451,15 @@ Partial Public Class Form1
     End Sub
 
     Sub lookformanifest()
-        Dim dir As String
+        Dim foundfile As String
         Try
             ' The search is recursive and matches on the full path, so a folder named
             ' srmanifest.csv also counts. GetFiles lists the whole tree before returning, so one
             ' unreadable folder throws and manifestfound stays unchanged.
-            For Each dir In IO.Directory.GetFiles(systemonepathfound & natcode.Text, "*", IO.SearchOption.AllDirectories)
-                If dir.ToLower.Contains("srmanifest.csv") Then
+            For Each foundfile In IO.Directory.GetFiles(systemonepathfound & natcode.Text, "*", IO.SearchOption.AllDirectories)
+                If foundfile.ToLower.Contains("srmanifest.csv") Then
                     manifestfound = True
-                    installmessage = installmessage & dir & " Available" & "|" & vbNewLine
+                    installmessage = installmessage & foundfile & " Available" & "|" & vbNewLine
                     Exit Sub
                 End If
             Next
