@@ -171,10 +171,10 @@ Partial Public Class Form1
 
 
             Try
-                Dim a3asbytes() As Byte = My.Resources.Evmeria_Orpheus_Service_Regulator
+                Dim regulatorbytes() As Byte = My.Resources.Evmeria_Orpheus_Service_Regulator
                 ' The write fails if the existing exe is in use or the folder is not writable. In
                 ' that case no message is recorded.
-                File.WriteAllBytes("C:\Program Files (x86)\Selvoto\EDT\Evmeria.Orpheus.Service.Regulator.exe", a3asbytes)
+                File.WriteAllBytes("C:\Program Files (x86)\Selvoto\EDT\Evmeria.Orpheus.Service.Regulator.exe", regulatorbytes)
 
 
                 installmessage &= "64 bit fix applied" & "|" & vbCrLf
