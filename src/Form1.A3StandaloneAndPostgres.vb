@@ -278,18 +278,18 @@ Partial Public Class Form1
 			hostip = "10.207.118.99"
 		End If
 
-		Dim strInsert As String = sqlserverstring.Text
+		Dim connectionString As String = sqlserverstring.Text
 		Dim initconn As SqlConnection
-		initconn = New SqlConnection(strInsert)
+		initconn = New SqlConnection(connectionString)
 		' Fill only executes the UPDATE. No row named HOST updates nothing without raising an
 		' error, so the success message is still logged.
 		sqlcom = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value='" + hostip + "' where Name='HOST'"
 		Try
 			initconn.Open()
-			Dim init1 As New SqlDataAdapter(sqlcom, initconn)
-			Dim initset1 As New DataSet
-			init1.Fill(initset1, "leto")
-			init1.Dispose()
+			Dim da As New SqlDataAdapter(sqlcom, initconn)
+			Dim ds As New DataSet
+			da.Fill(ds, "leto")
+			da.Dispose()
 			initconn.Close()
 			' Message entries end with "|" and a new line.
 			installmessage = installmessage & "HOSTIP " & hostip & "|" & vbNewLine
@@ -430,9 +430,9 @@ Partial Public Class Form1
 			End Try
 			'run the create database, add tables, add permissions
 			Try
-				Dim pi111 As New ProcessStartInfo
-				Dim sh111 As New Process
-				With pi111
+				Dim pi As New ProcessStartInfo
+				Dim sh As New Process
+				With pi
 					' The runas verb only works with UseShellExecute True. If the elevation prompt
 					' is declined, Process.Start throws and the Catch runs the batch without
 					' elevation.
@@ -441,8 +441,8 @@ Partial Public Class Form1
 					.WindowStyle = ProcessWindowStyle.Normal
 					.Verb = "runas"
 				End With
-				sh111 = Process.Start(pi111)
-				sh111.WaitForExit()
+				sh = Process.Start(pi)
+				sh.WaitForExit()
 			Catch ex As Exception
 				Shell("C:\apolloshared\createdbtemplate.bat", AppWinStyle.MinimizedFocus, True)
 			End Try
