@@ -242,16 +242,8 @@ Partial Public Class Form1
 					End Try
 					Thread.Sleep(3000)
 					Try
-						Dim splprod = My.Resources.Evmeria_IM1_Ping_Configuration
-
-						Dim strFilePath As String = "C:\Program Files (x86)\Selvoto\EDT\IM1\ExtendedMetricsConfigurationScripts\Evmeria_IM1_Ping_Configuration.sql"
-						System.IO.File.WriteAllText(strFilePath, splprod)
-
-
-						Dim splprod1 = My.Resources.Evmeria_IM1_Ping_Configuration_RunExample
-
-						Dim strFilePath1 As String = "C:\Program Files (x86)\Selvoto\EDT\IM1\ExtendedMetricsConfigurationScripts\Evmeria_IM1_Ping_Configuration-RunExample.sql"
-						System.IO.File.WriteAllText(strFilePath1, splprod1)
+						System.IO.File.WriteAllText("C:\Program Files (x86)\Selvoto\EDT\IM1\ExtendedMetricsConfigurationScripts\Evmeria_IM1_Ping_Configuration.sql", My.Resources.Evmeria_IM1_Ping_Configuration)
+						System.IO.File.WriteAllText("C:\Program Files (x86)\Selvoto\EDT\IM1\ExtendedMetricsConfigurationScripts\Evmeria_IM1_Ping_Configuration-RunExample.sql", My.Resources.Evmeria_IM1_Ping_Configuration_RunExample)
 						installmessage = installmessage & "IM1 PING SQL FILES COPIED - OK" & vbTab
 					Catch ex As Exception
 						installmessage = installmessage & "IM1 PING SQL FILES COPIED - FAILED" & vbTab
@@ -262,34 +254,32 @@ Partial Public Class Form1
 					Try
 						Using connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
 							connection.Open()
-							Dim sqlStatement As String = TextBox9.Text
-							Dim boxIDCommand As SqlCommand = New SqlCommand()
-							boxIDCommand.CommandText = sqlStatement
-							boxIDCommand.CommandType = CommandType.Text
-							boxIDCommand.CommandTimeout = 30
-							boxIDCommand.Connection = connection
-							Dim comboTable As DataTable = New DataTable()
+							Dim command As SqlCommand = New SqlCommand()
+							command.CommandText = TextBox9.Text
+							command.CommandType = CommandType.Text
+							command.CommandTimeout = 30
+							command.Connection = connection
+							Dim results As DataTable = New DataTable()
 							' The reader is drained into a table that is then discarded, so only the
 							' statement's side effects matter.
-							comboTable.Load(boxIDCommand.ExecuteReader())
-							boxIDCommand.Dispose()
-							boxIDCommand = Nothing
+							results.Load(command.ExecuteReader())
+							command.Dispose()
+							command = Nothing
 							connection.Close()
 						End Using
 					Catch ex As Exception
 						Try
 							Using connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
 								connection.Open()
-								Dim sqlStatement As String = TextBox10.Text
-								Dim boxIDCommand As SqlCommand = New SqlCommand()
-								boxIDCommand.CommandText = sqlStatement
-								boxIDCommand.CommandType = CommandType.Text
-								boxIDCommand.CommandTimeout = 30
-								boxIDCommand.Connection = connection
-								Dim comboTable As DataTable = New DataTable()
-								comboTable.Load(boxIDCommand.ExecuteReader())
-								boxIDCommand.Dispose()
-								boxIDCommand = Nothing
+								Dim command As SqlCommand = New SqlCommand()
+								command.CommandText = TextBox10.Text
+								command.CommandType = CommandType.Text
+								command.CommandTimeout = 30
+								command.Connection = connection
+								Dim results As DataTable = New DataTable()
+								results.Load(command.ExecuteReader())
+								command.Dispose()
+								command = Nothing
 								connection.Close()
 							End Using
 						Catch ex1 As Exception
@@ -301,23 +291,19 @@ Partial Public Class Form1
 					Try
 						Using connection As SqlConnection = New SqlConnection(Me.sqlserverstring.Text)
 							connection.Open()
-							Dim sqlStatement As String = TextBox11.Text
-							Dim boxIDCommand As SqlCommand = New SqlCommand()
-							boxIDCommand.CommandText = sqlStatement
-							boxIDCommand.CommandType = CommandType.Text
-							boxIDCommand.CommandTimeout = 30
-							boxIDCommand.Connection = connection
-							Dim comboTable As DataTable = New DataTable()
-							comboTable.Load(boxIDCommand.ExecuteReader())
-							boxIDCommand.Dispose()
-							boxIDCommand = Nothing
+							Dim command As SqlCommand = New SqlCommand()
+							command.CommandText = TextBox11.Text
+							command.CommandType = CommandType.Text
+							command.CommandTimeout = 30
+							command.Connection = connection
+							Dim results As DataTable = New DataTable()
+							results.Load(command.ExecuteReader())
+							command.Dispose()
+							command = Nothing
 							connection.Close()
 						End Using
 						installmessage = installmessage & "IM1 PING METRICS INSTALLED - OK" & vbTab
-						Dim splprod2 = My.Resources.pingmetricsdone
-
-						Dim strFilePath2 As String = "C:\apolloshared\SelvoTo\InstallScripts\pingmetrics.log"
-						System.IO.File.WriteAllText(strFilePath2, splprod2)
+						System.IO.File.WriteAllText("C:\apolloshared\SelvoTo\InstallScripts\pingmetrics.log", My.Resources.pingmetricsdone)
 					Catch ex As Exception
 						' When the statement itself failed, the scripts folder is removed so that the
 						' next run tries again.
