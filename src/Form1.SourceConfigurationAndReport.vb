@@ -245,97 +245,97 @@ Partial Public Class Form1
     Public Sub changetppstrategicdir()
         Dim strsql As String
         Dim dbsql As String = sqlserverstring.Text
-        Dim myDataSetString As New DataSet
-        Dim myConnectionString As New SqlConnection(dbsql)
+        Dim ds As New DataSet
+        Dim con As New SqlConnection(dbsql)
 
         strsql = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value=@Value where Name='STRATEGICREPORTDIR'"
         Try
 
-            myConnectionString.Open()
-            Dim myDataAdapterString As New SqlDataAdapter(strsql, myConnectionString)
-            myDataAdapterString.SelectCommand.Parameters.AddWithValue("@Value", Convert.ToString(systemonepathfound))
-            myDataAdapterString.Fill(myDataSetString, "leto")
-            myDataAdapterString.Dispose()
-            myConnectionString.Close()
+            con.Open()
+            Dim da As New SqlDataAdapter(strsql, con)
+            da.SelectCommand.Parameters.AddWithValue("@Value", Convert.ToString(systemonepathfound))
+            da.Fill(ds, "leto")
+            da.Dispose()
+            con.Close()
         Catch myerror As Exception
-            myConnectionString.Close()
+            con.Close()
             installmessage = installmessage & "STRATEGICREPORTDIR - ERROR" & "|" & vbCrLf
         Finally
 
-            myConnectionString.Close()
+            con.Close()
         End Try
     End Sub
     Public Sub changetppdirectory()
         Dim strsql As String
         Dim dbsql As String = sqlserverstring.Text
-        Dim myDataSetString As New DataSet
-        Dim myConnectionString As New SqlConnection(dbsql)
+        Dim ds As New DataSet
+        Dim con As New SqlConnection(dbsql)
 
         strsql = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value=@Value where Name='DIRECTORY'"
         Try
 
-            myConnectionString.Open()
-            Dim myDataAdapterString As New SqlDataAdapter(strsql, myConnectionString)
-            myDataAdapterString.SelectCommand.Parameters.AddWithValue("@Value", Convert.ToString(systemonepathfound & natcode.Text))
-            myDataAdapterString.Fill(myDataSetString, "leto")
-            myDataAdapterString.Dispose()
-            myConnectionString.Close()
+            con.Open()
+            Dim da As New SqlDataAdapter(strsql, con)
+            da.SelectCommand.Parameters.AddWithValue("@Value", Convert.ToString(systemonepathfound & natcode.Text))
+            da.Fill(ds, "leto")
+            da.Dispose()
+            con.Close()
         Catch myerror As Exception
-            myConnectionString.Close()
+            con.Close()
             installmessage = installmessage & "DIRECTORY - ERROR" & "|" & vbCrLf
         Finally
 
-            myConnectionString.Close()
+            con.Close()
         End Try
     End Sub
     Public Sub runinhouremisupdate()
         Dim strsql As String
         Dim dbsql As String = sqlserverstring.Text
-        Dim myDataSetString As New DataSet
-        Dim myConnectionString As New SqlConnection(dbsql)
+        Dim ds As New DataSet
+        Dim con As New SqlConnection(dbsql)
 
         strsql = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value=@Value where Name='RUNINHOUR' and SourceID = @SourceID"
         Try
 
-            myConnectionString.Open()
-            Dim myDataAdapterString As New SqlDataAdapter(strsql, myConnectionString)
-            myDataAdapterString.SelectCommand.Parameters.AddWithValue("@Value", Convert.ToString(runinhouremis))
-            myDataAdapterString.SelectCommand.Parameters.AddWithValue("@SourceID", Convert.ToString(emisloaderid))
-            myDataAdapterString.Fill(myDataSetString, "leto")
-            myDataAdapterString.Dispose()
-            myConnectionString.Close()
+            con.Open()
+            Dim da As New SqlDataAdapter(strsql, con)
+            da.SelectCommand.Parameters.AddWithValue("@Value", Convert.ToString(runinhouremis))
+            da.SelectCommand.Parameters.AddWithValue("@SourceID", Convert.ToString(emisloaderid))
+            da.Fill(ds, "leto")
+            da.Dispose()
+            con.Close()
             installmessage = installmessage & "RUNINHOUR " & runinhouremis & "|" & vbCrLf
         Catch myerror As Exception
-            myConnectionString.Close()
+            con.Close()
             installmessage = installmessage & "RUNINHOUR ERROR" & "|" & vbCrLf
         Finally
 
-            myConnectionString.Close()
+            con.Close()
         End Try
     End Sub
     Public Sub runinhourtppupdate()
         Dim strsql As String
         Dim dbsql As String = sqlserverstring.Text
-        Dim myDataSetString As New DataSet
-        Dim myConnectionString As New SqlConnection(dbsql)
+        Dim ds As New DataSet
+        Dim con As New SqlConnection(dbsql)
 
         strsql = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value=@Value where Name='RUNINHOUR' and SourceID = @SourceID"
         Try
 
-            myConnectionString.Open()
-            Dim myDataAdapterString As New SqlDataAdapter(strsql, myConnectionString)
-            myDataAdapterString.SelectCommand.Parameters.AddWithValue("@Value", Convert.ToString(runinhourtpp))
-            myDataAdapterString.SelectCommand.Parameters.AddWithValue("@SourceID", Convert.ToString(tpploaderid))
-            myDataAdapterString.Fill(myDataSetString, "leto")
-            myDataAdapterString.Dispose()
-            myConnectionString.Close()
+            con.Open()
+            Dim da As New SqlDataAdapter(strsql, con)
+            da.SelectCommand.Parameters.AddWithValue("@Value", Convert.ToString(runinhourtpp))
+            da.SelectCommand.Parameters.AddWithValue("@SourceID", Convert.ToString(tpploaderid))
+            da.Fill(ds, "leto")
+            da.Dispose()
+            con.Close()
             installmessage = installmessage & "DATA LOAD RUNINHOUR " & runinhourtpp & "|" & vbCrLf
         Catch myerror As Exception
             installmessage = installmessage & "DATA LOAD RUNINHOUR - ERROR" & "|" & vbCrLf
-            myConnectionString.Close()
+            con.Close()
         Finally
 
-            myConnectionString.Close()
+            con.Close()
         End Try
     End Sub
     Public Sub runinhourandmetricscheck()
@@ -351,47 +351,47 @@ Partial Public Class Form1
     Public Sub metricschange()
         Dim strsql As String
         Dim dbsql As String = sqlserverstring.Text
-        Dim myDataSetString As New DataSet
-        Dim myConnectionString As New SqlConnection(dbsql)
+        Dim ds As New DataSet
+        Dim con As New SqlConnection(dbsql)
 
         strsql = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value=@Value where Name='RUNINHOUR' and SourceID = @SourceID and Value <> '-1'"
         Try
 
-            myConnectionString.Open()
-            Dim myDataAdapterString As New SqlDataAdapter(strsql, myConnectionString)
-            myDataAdapterString.SelectCommand.Parameters.AddWithValue("@Value", Convert.ToString(runinhourmetrics))
-            myDataAdapterString.SelectCommand.Parameters.AddWithValue("@SourceID", Convert.ToString(metricsid))
-            myDataAdapterString.Fill(myDataSetString, "leto")
-            myDataAdapterString.Dispose()
-            myConnectionString.Close()
+            con.Open()
+            Dim da As New SqlDataAdapter(strsql, con)
+            da.SelectCommand.Parameters.AddWithValue("@Value", Convert.ToString(runinhourmetrics))
+            da.SelectCommand.Parameters.AddWithValue("@SourceID", Convert.ToString(metricsid))
+            da.Fill(ds, "leto")
+            da.Dispose()
+            con.Close()
             installmessage = installmessage & "METRICS RUNINHOUR " & runinhourmetrics & "|" & vbCrLf
         Catch myerror As Exception
             installmessage = installmessage & "METRICS RUNINHOUR - ERROR" & "|" & vbCrLf
-            myConnectionString.Close()
+            con.Close()
         Finally
 
-            myConnectionString.Close()
+            con.Close()
         End Try
     End Sub
     Public Sub archivefilesfalse()
         Dim strsql As String
         Dim dbsql As String = sqlserverstring.Text
-        Dim myDataSetString As New DataSet
-        Dim myConnectionString As New SqlConnection(dbsql)
+        Dim ds As New DataSet
+        Dim con As New SqlConnection(dbsql)
 
         strsql = "UPDATE [EDTV2].[dbo].[SourceConfiguration] SET Value='false' where Name='ARCHIVEFILES'"
         Try
 
-            myConnectionString.Open()
-            Dim myDataAdapterString As New SqlDataAdapter(strsql, myConnectionString)
-            myDataAdapterString.Fill(myDataSetString, "leto")
-            myDataAdapterString.Dispose()
-            myConnectionString.Close()
+            con.Open()
+            Dim da As New SqlDataAdapter(strsql, con)
+            da.Fill(ds, "leto")
+            da.Dispose()
+            con.Close()
         Catch myerror As Exception
-            myConnectionString.Close()
+            con.Close()
         Finally
 
-            myConnectionString.Close()
+            con.Close()
         End Try
     End Sub
     Public Sub readlogandinifiles()
