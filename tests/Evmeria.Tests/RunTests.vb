@@ -2,7 +2,8 @@
 Public Class RunTests
 
     Private Shared Function Run(code As String, system As String) As String
-        Dim output = Machine.RunCommand("bash", {Path.Combine(Machine.Root, "stubs", "start"), code, system})
+        Dim output = Machine.RunCommand("bash", {"-c", "exec '" & Path.Combine(Machine.Root, "stubs", "start") & "' " & code & " " & system & " 2>&1"})
+        Assert.True(output.Contains("NatCode: "), output)
         Return output.Substring(output.IndexOf("NatCode: "))
     End Function
 
